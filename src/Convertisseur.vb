@@ -550,7 +550,6 @@ Public Class Convertisseur
         LabelHec.Text = Name_Hec
         LabelHec2.Text = Name_Hec
         My.Settings.Fichier_SND = Name_Hec
-        Flag_Hec = True
     End Sub
     Private Sub Convertisseur_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         MAJ_Param()
@@ -614,7 +613,6 @@ Public Class Convertisseur
             LabelHec.Text = Name_Hec
             LabelHec2.Text = Name_Hec
             My.Settings.Fichier_SND = Name_Hec
-            Flag_Hec = True
         End If
     End Sub
 

@@ -892,58 +892,51 @@ Module Hector
             Case &H2000
                 m_AU(0) = (Value And &H80) = &H80
                 m_AU(8) = (Value And &H40) = &H40
-                Aff_AU()
 
             Case &H2001
                 m_AU(1) = (Value And &H80) = &H80
                 m_AU(9) = (Value And &H40) = &H40
-                Aff_AU()
 
             Case &H2002
                 m_AU(2) = (Value And &H80) = &H80
                 m_AU(10) = (Value And &H40) = &H40
-                Aff_AU()
 
             Case &H2003
                 m_AU(3) = (Value And &H80) = &H80
                 m_AU(11) = (Value And &H40) = &H40
-                Aff_AU()
 
             Case &H2800
                 m_AU(4) = (Value And &H80) = &H80
                 m_AU(12) = (Value And &H40) = &H40
-                Aff_AU()
 
             Case &H2801
                 m_AU(5) = (Value And &H80) = &H80
                 m_AU(13) = (Value And &H40) = &H40
-                Aff_AU()
 
             Case &H2802
                 m_AU(6) = (Value And &H80) = &H80
                 m_AU(14) = (Value And &H40) = &H40
-                Aff_AU()
 
 
             Case &H2803
                 m_AU(7) = (Value And &H80) = &H80
                 m_AU(15) = (Value And &H40) = &H40
-                Aff_AU()
 
             Case &H3000
                 ' While the force-mixer box is checked, the program cannot change the mixer.
                 If MainForm.CheckForceMixer.Checked = False Then
                     m_ValMixer = Value And &H7
                 End If
-                Aff_AU()
 
         End Select
-        ' Runs for every address, so the whole chip state is pushed again on each write.
+        ' Runs for every address, so the whole chip state is pushed again on each write, then
+        ' shown with the envelope mode that Update_Sound has just set.
         Update_Sound()
+        Aff_AU()
 
     End Sub
 
-    Private Sub Aff_AU()
+    Public Sub Aff_AU()
         With MainForm
             ' The debug controls are only touched while Debug_SN is set.
             If .Debug_SN = True Then

@@ -422,9 +422,15 @@ Public Class Transfert
 
     End Sub
 
+    ' Largeurs options cachées et montrées, 440 et 800 dans le concepteur, où les options commencent
+    ' à x = 430 ; sous Mono la police agrandit tout (environ 1,28) : elles suivent CheckPhase.
+    Private Largeur_Fermee, Largeur_Ouverte As Integer
+
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Width = 440
+        Largeur_Fermee = 440 * CheckPhase.Left \ 430
+        Largeur_Ouverte = 800 * CheckPhase.Left \ 430
+        Width = Largeur_Fermee
         TextBoxSynchro.Text = "1.75"
         TextBoxUn.Text = "1.15"
         TextBoxZero.Text = "0.55"
@@ -453,11 +459,11 @@ Public Class Transfert
 
     Private Sub Button_option_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_option.Click
 
-        If Width <= 440 Then
-            Width = 800
+        If Width <= Largeur_Fermee Then
+            Width = Largeur_Ouverte
             Button_option.Text = "Options avancées <<"
         Else
-            Width = 440
+            Width = Largeur_Fermee
             Button_option.Text = "Options avancées >>"
         End If
 

@@ -318,11 +318,11 @@ ED_C0:
 #Region " Instructions IX/IY "
 
     ''' <summary>
-    ''' Formats the byte in decimal with ToString. Any sign comes from nxtpcb, because callers
-    ''' always write " +" in front of it.
+    ''' Formats the displacement byte in signed decimal: 128 to 255 are -128 to -1. Callers
+    ''' always write " +" in front of it, so IX-2 lists as "IX +-2".
     ''' </summary>
     Private Function desa_dpl() As String
-        Return nxtpcb.ToString
+        Return ((nxtpcb() Xor &H80) - &H80).ToString
     End Function
 
     ''' <summary>

@@ -59,6 +59,30 @@ Public Class ConvertisseurTests
         Assert.Equal(Attendu.ToArray(), Vid)
     End Sub
 
+    ''' <summary>
+    ''' « 1- Charge WAV » puis « 3- Lancer Traitement » sans « 2- Sauve Hec » : le message le
+    ''' demande, et le programme continue.
+    ''' </summary>
+    <Fact>
+    Public Sub Traitement_Sans_Fichier_Snd_Nomme_Le_Demande()
+        Dim Wav As String = Path.GetTempFileName()
+        File.WriteAllBytes(Wav, New Byte(99) {})
+        Dim f As New Convertisseur()
+        f.Show()
+        Machine.Repond_Boite_Fichier(Wav)
+        f.ButtonWav.PerformClick()
+        Dim Message As Boolean = False
+        Machine.Repond(Function(Boite) Boite.GetType().Name.Contains("MessageBox"),
+                       Sub(Boite)
+                           Message = True
+                           Boite.Close()
+                       End Sub)
+        f.ButtonTrait.PerformClick()
+        f.Dispose()
+        File.Delete(Wav)
+        Assert.True(Message)
+    End Sub
+
     <Fact>
     Public Sub Scripting_FileSystemObject_Efface_Les_Fichiers_Du_Motif()
         ' Ce que fait « 7-Efface rep. » : CreateObject trouve le remplaçant du dossier stubs/.

@@ -58,29 +58,35 @@ Public Class MainFormTests
     End Function
 
     ''' <summary>
-    ''' LD A,1 : INC A : LD (&amp;H5000),A : JR $ ; arrêt sur &amp;H4203 posé par AdvDebug, puis A et
-    ''' l'octet de &amp;H5001 changés comme le font Modif_Reg et Modif_Mem, puis on continue.
+    ''' LD A,1 : INC A : LD (&amp;H5000),A : JR $ ; arrêt et trace du Hector seuls posés par
+    ''' AdvDebug (la case du Disc II, décochée, garde l'adresse 0000 où il repart au Reset), puis A
+    ''' et l'octet de &amp;H5001 changés comme le font Modif_Reg et Modif_Mem, puis on continue.
     ''' </summary>
     <Fact>
     Public Sub Point_D_Arret_Puis_Registre_Et_Memoire_Modifies()
         Dim f As MainForm = Machine.Demarre(0, 2)
-        Dim Code() As Byte = {&H3E, &H1, &H3C, &H32, &H0, &H50, &H18, &HFE}
-        Array.Copy(Code, 0, mem_P0, &H4200, Code.Length)
-        f.Proc.regPC = &H4200
         Dim Debug As New AdvDebug
         Debug.Show()
         Debug.CheckDebug_H.Checked = True
+        Debug.CheckTrace_H.Checked = True
         Debug.TextAdr_H.Text = "4203"
         Debug.ButtonOK.PerformClick()
         Try
+            f.Reset_Machine()
+            Dim Code() As Byte = {&H3E, &H1, &H3C, &H32, &H0, &H50, &H18, &HFE}
+            Array.Copy(Code, 0, mem_P0, &H4200, Code.Length)
+            f.Proc.regPC = &H4200
             f.Execute_Image()
             Assert.True(f.Arret)
             Assert.Equal(&H4203, f.Proc.regPC)
             Assert.Equal(2, f.Proc.regA)
+            Assert.Contains("H 4202", f.TextTraceZ80.Text)
+            Assert.DoesNotContain("D2 ", f.TextTraceZ80.Text)
             f.Ecrit_Registre(f.Proc, "AF", &H7700)
             f.Ecrit_Memoire(&H5001, &H99, 0, 0)
         Finally
             f.Debuggage = False
+            f.ModeTrace = False
             f.Arret = False
         End Try
         f.Execute_Image()

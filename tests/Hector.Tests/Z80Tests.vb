@@ -153,10 +153,11 @@ Public Class Z80Tests
     End Sub
 
     <Fact>
-    Public Sub Desassemblage_Avec_DD_CB()
-        Dim prog() As Integer = {&HDD, &H21, &H0, &H60, &HDD, &HCB, &H5, &HC6, &HFD, &HCB, &H2, &H7E, &HED, &HB0, &H3E, &H12, &HC9}
+    Public Sub Desassemblage_Avec_DD_CB_Et_Deplacements_Signes()
+        ' Les déplacements &H80 à &HFF sont -128 à -1.
+        Dim prog() As Integer = {&HDD, &H21, &H0, &H60, &HDD, &HCB, &H5, &HC6, &HFD, &HCB, &HFF, &H7E, &HDD, &H7E, &HFE, &HED, &HB0, &H3E, &H12, &HC9}
         Lancer(0, prog)
-        Dim attendu() As String = {" LD    IX,6000", " SET    0,(IX +5)", " BIT    7,(IY +2)", " LDIR", " LD    A,12", " RET   "}
+        Dim attendu() As String = {" LD    IX,6000", " SET    0,(IX +5)", " BIT    7,(IY +-1)", " LD    A,(IX +-2)", " LDIR", " LD    A,12", " RET   "}
         For Each ligne In attendu
             Assert.Equal(ligne, cpu.desa_Z80())
         Next
