@@ -111,8 +111,10 @@ Partial Public Module Arduino
         Select Case PAS_SP_N1
             Case 0
                 ' Uses the public Index as its countdown, so every line written overwrites Index.
+                ' An empty line goes straight to CR LF.
                 Index = Phrase.Length
                 PAS_SP_N1 += 1
+                If Index = 0 Then PAS_SP_N1 = 3
             Case 1
                 carac = ChrW(Asc(Mid(Phrase, Phrase.Length - Index + 1, 1)))
                 If Ecrit_Caractere(AscW(carac)) Then PAS_SP_N1 += 1

@@ -64,7 +64,8 @@ Partial Public Module Arduino
                 If Envoi_Octet(Fichier_Adr_L) Then Pas_Fonction += 1
                 Amplitude = 0
             Case 8 'Envoi memoire
-
+                ' An empty file ends with its header: the machine expects no byte.
+                If Pointeur >= Fichier.Length Then Pas_Fonction += 1 : Exit Select
                 If Envoi_Octet(Fichier(Pointeur)) Then
                     Pointeur += 1
                     If Pointeur >= Fichier.Length Then Pas_Fonction += 1
@@ -115,9 +116,9 @@ Partial Public Module Arduino
                 Amplitude_T = MainForm.Conv_Strg_To_Int(Param_Fonction(3))
                 Fichier_lgr_H = (Amplitude_T >> 8)
                 Fichier_lgr_L = Amplitude_T And 255
-                ' Address plus length must not pass 65535, so &HF000 + &H2000 fails. Step 99
-                ' follows directly from here, so nothing is sent.
-                If Amplitude_T + Amplitude > 2 ^ 16 - 1 Then Pas_Fonction = 99
+                ' The area must end at 65535 at most, so &HF000 + &H2000 fails and &HFFF0 + &H10
+                ' passes. Step 99 follows directly from here, so nothing is sent.
+                If Amplitude_T + Amplitude > 2 ^ 16 Then Pas_Fonction = 99
                 Fichier = New Byte(Amplitude_T - 1) {}
             Case 1 'Commande SAVE
                 If PVideo Then
@@ -141,6 +142,8 @@ Partial Public Module Arduino
                 Amplitude = 0
             Case 6 'Reception memoire
 
+                ' A zero length ends here: the machine sends no byte.
+                If Pointeur >= Amplitude_T Then Pas_Fonction += 1 : Exit Select
                 ' Passing an array element ByRef lets the byte land directly in the array.
                 If Lit_Octet(Fichier(Pointeur)) Then
                     Pointeur += 1
@@ -257,6 +260,8 @@ Partial Public Module Arduino
                 ' in Disc2_data_read, one byte per count.
                 Select Case Flag
                     Case 0 ' On attend la sequence FE.xx.xx.xx - ON envoi quand meme le playerL_H
+                        ' A group of four starts only if the film holds all of it.
+                        If Pointeur + 4 > Player.Length Then Pas_Fonction += 1 : Exit Select
                         If Pointeur = 0 Then
                             If Envoi_Octet(Player(Pointeur)) Then
                                 Pointeur += 1
@@ -294,8 +299,8 @@ Partial Public Module Arduino
                             Disc2_data_write = Player(Pointeur)
 
                             Pointeur += 1
-                            ' The end is tested only on the fourth byte of a group. After the
-                            ' first byte, the stream therefore runs in whole groups of four.
+                            ' The end is tested on the fourth byte of a group and before the
+                            ' next one, so the stream runs in whole groups of four.
                             If Pointeur >= Player.Length Then Pas_Fonction += 1
                             Flag = 0
                         End If
@@ -457,7 +462,8 @@ Partial Public Module Arduino
 
 
             Case 2 'Envoi memoire
-
+                ' An empty file sends nothing.
+                If Pointeur >= File_Type.Length Then Pas_Fonction += 1 : Exit Select
                 ' File bytes are sent raw, including CR and LF, and no line ending is added.
                 If Ecrit_Caractere(File_Type(Pointeur)) Then
                     Pointeur += 1
@@ -891,9 +897,9 @@ Partial Public Module Arduino
                     Disc2_data_write = Fichier(Pointeur)
 
                     Pointeur += 1
-                    ' Streaming stops after the first byte sent with bit 0 set, whatever
-                    ' Pointeur_Max is.
-                    If (Disc2_data_write And 1) = 1 Then Pas_Fonction += 1
+                    ' Streaming stops after the first byte sent with bit 0 set, or at the
+                    ' end of the file.
+                    If (Disc2_data_write And 1) = 1 Or Pointeur >= Pointeur_Max Then Pas_Fonction += 1
 
                 End If
 

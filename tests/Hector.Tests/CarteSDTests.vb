@@ -83,6 +83,10 @@ Public Class CarteSDTests
         Assert.Contains("SD/A.TXT" & vbCr, Ecran.ToString())
         Commande("TYPE A.TXT")
         Assert.Contains("BONJOUR", Ecran.ToString())
+        ' Un fichier vide : rien à envoyer, l'invite revient.
+        File.WriteAllBytes(Path.Combine(Dossier, "SD", "VIDE.TXT"), {})
+        Commande("TYPE VIDE.TXT")
+        Assert.Contains("Type File name : VIDE.TXT", Ecran.ToString())
         Commande("XYZ")
         Assert.Contains("Commande inconnue", Ecran.ToString())
     End Sub
@@ -96,6 +100,10 @@ Public Class CarteSDTests
         ' Puis GO : le programme (LD A,&H5A ; LD (&H4300),A ; RET) tourne et revient.
         Commande("GO 4200")
         Assert.Equal(CByte(&H5A), mem_P0(&H4300))
+        ' Un fichier vide : l'en-tête seul (longueur 0), la mémoire ne change pas.
+        File.WriteAllBytes(Path.Combine(Dossier, "SD", "VIDE.BIN"), {})
+        Commande("LOAD VIDE.BIN 4200")
+        Assert.Equal(Octets, mem_P0.Skip(&H4200).Take(Octets.Length).ToArray())
     End Sub
 
     <Fact>
@@ -105,6 +113,9 @@ Public Class CarteSDTests
         Next
         Commande("SAVE S.BIN 4200 10")
         Assert.Equal(mem_P0.Skip(&H4200).Take(16).ToArray(), File.ReadAllBytes(Path.Combine(Dossier, "SD", "S.BIN")))
+        ' Une longueur 0 écrit un fichier vide.
+        Commande("SAVE Z.BIN 4200 0")
+        Assert.Empty(File.ReadAllBytes(Path.Combine(Dossier, "SD", "Z.BIN")))
     End Sub
 
     <Fact>
@@ -137,6 +148,10 @@ Public Class CarteSDTests
             Assert.Equal(5070L, Fronts(i) - Fronts(i - 1))
         Next
         Assert.False(f.Bit_Son)
+        ' Sans octet de fin (bit 0), le flot s'arrête au bout du fichier et l'invite revient.
+        File.WriteAllBytes(Path.Combine(Dossier, "SD", "SANS.SND"), Snd.Take(Snd.Count - 1).ToArray())
+        Commande("PLAY SANS.SND")
+        Assert.Contains("Freq =", Ecran.ToString())
     End Sub
 
     <Fact>
@@ -148,6 +163,11 @@ Public Class CarteSDTests
                           {&H80, &HF0, &H0, &H5A, &H42, 1, 2, 3, &H0, &H10, &H0, &H3F, 0, 1, 1, 0})
         Commande("VIDEO F.VID")
         Assert.Equal({&H5A, 0, 1, 2, 3}, mem_H.Skip(&HF000).Take(5).Select(Function(b) CInt(b)).ToArray())
+        Assert.Contains("Fin de la video!", Ecran.ToString())
+        ' Un film tronqué au milieu d'un enregistrement : l'enregistrement incomplet n'est pas envoyé.
+        File.WriteAllBytes(Path.Combine(Dossier, "SD", "T.VID"), {&H80, &HF0, &H20, &H77, &H42, 1, 2})
+        Commande("VIDEO T.VID")
+        Assert.Equal(CByte(&H77), mem_H(&HF020))
         Assert.Contains("Fin de la video!", Ecran.ToString())
     End Sub
 
