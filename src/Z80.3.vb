@@ -393,19 +393,19 @@ ED_C0:
                 ' immediate byte. This matches the Z80 order prefix, &H36, d, n.
                 Return " LD    (" & RegID & " +" & desa_dpl() & ")," & Caractere_hex(nxtpcb)
             Case &H37 To &H38
-                ' These placeholders, and those from &H3A to &H5F, also consume one more byte
-                ' through desa_dpl and append it. The others from &H78 on read nothing more.
-                Return " DEC  PC ?? (desa_id)" & desa_dpl()
+                ' These codes take no displacement: like the other placeholders, they read
+                ' nothing more.
+                Return " DEC  PC ?? (desa_id)"
             Case &H39
                 Return " ADD   " & RegID & ",SP"
             Case &H3A To &H3F
-                Return " DEC  PC ?? (desa_id)" & desa_dpl()
+                Return " DEC  PC ?? (desa_id)"
         End Select
 
 
         Select Case Valeur
             Case &H40 To &H43
-                Return " DEC  PC ?? (desa_id)" & desa_dpl()
+                Return " DEC  PC ?? (desa_id)"
             Case &H44
                 Return " LD    B," & RegID & "H"
             Case &H45
@@ -413,7 +413,7 @@ ED_C0:
             Case &H46
                 Return " LD    B,(" & RegID & " +" & desa_dpl() & ")"
             Case &H47 To &H4B
-                Return " DEC  PC ?? (desa_id)" & desa_dpl()
+                Return " DEC  PC ?? (desa_id)"
             Case &H4C
                 Return " LD    C," & RegID & "H"
             Case &H4D
@@ -421,7 +421,7 @@ ED_C0:
             Case &H4E
                 Return " LD    C,(" & RegID & " +" & desa_dpl() & ")"
             Case &H4F To &H53
-                Return " DEC  PC ?? (desa_id)" & desa_dpl()
+                Return " DEC  PC ?? (desa_id)"
             Case &H54
                 Return " LD    D," & RegID & "H"
             Case &H55
@@ -429,7 +429,7 @@ ED_C0:
             Case &H56
                 Return " LD    D,(" & RegID & " +" & desa_dpl() & ")"
             Case &H57 To &H5B
-                Return " DEC  PC ?? (desa_id)" & desa_dpl()
+                Return " DEC  PC ?? (desa_id)"
             Case &H5C
                 Return " LD    E," & RegID & "H"
             Case &H5D
@@ -437,7 +437,7 @@ ED_C0:
             Case &H5E
                 Return " LD    E,(" & RegID & " +" & desa_dpl() & ")"
             Case &H5F
-                Return " DEC  PC ?? (desa_id)" & desa_dpl()
+                Return " DEC  PC ?? (desa_id)"
             Case &H60
                 Return " LD    " & RegID & "H,B"
             Case &H61
