@@ -262,10 +262,13 @@ Module Hector
                     ' Phi_K7 and State_Port4000 are Static, so the last edge is remembered across
                     ' calls and across recordings.
                     Phi_K7 = m_CK_signal
-                    If Enregistre_WAV = True Then
-                        Remplir_bit_WAVE((Value And &H80) <> 0, ValourSonAjout)
-                    Else
-                        Remplir_bit_K7((Value And &H80) <> 0, ValourSonAjout)
+                    ' Edges are stored only while a recording runs.
+                    If Enregistre_en_cours Then
+                        If Enregistre_WAV = True Then
+                            Remplir_bit_WAVE((Value And &H80) <> 0, ValourSonAjout)
+                        Else
+                            Remplir_bit_K7((Value And &H80) <> 0, ValourSonAjout)
+                        End If
                     End If
                 End If
                 ' Saved on every write so the next write compares bit 7 against this one.
@@ -425,8 +428,9 @@ Module Hector
         FilePut(e, Resolution_Echantillonnage)
         FilePut(e, Cmd)
         FilePut(e, Longueur_Data_Chunk)
-        ' Shrinks the buffer so only the recorded part plus a few trailing entries is written.
-        ReDim Preserve WAVEOUT(0 To Position_Enregistre + 10)
+        ' Shrinks the buffer so only the recorded part plus the five trailing entries counted in
+        ' Longueur_Data_Chunk is written.
+        ReDim Preserve WAVEOUT(0 To Position_Enregistre + 4)
         FilePut(e, WAVEOUT)
 
         FileClose(e)
@@ -643,6 +647,8 @@ Module Hector
         Dim a As Integer
         Dim realAdrHLH As Integer
 
+        ' The previous frame's bitmap is released before a new one replaces it.
+        If Screen IsNot Nothing Then Screen.Dispose()
         Select Case Resolution
             Case 2 'Hi res 480x225 coul monochrome
                 realAdrHLH = 49152

@@ -159,7 +159,8 @@ Public Class K7
             'Rebobine
             If Me.Pointeur_Octet >= Me.LenghtK7 Then
                 Me.EtatK7 = 0
-                Me.Liste_Bloc &= vbCrLf & vbCrLf & "Nombre de bloc de donnés lus :" & Nb_Bloc + 1
+                ' A block that ended here is already counted; one cut short by the file end is not.
+                Me.Liste_Bloc &= vbCrLf & vbCrLf & "Nombre de bloc de donnés lus :" & IIf(bit_finish, Nb_Bloc + 1, Nb_Bloc)
             End If
         End If
         ' Sync ends here. The bit position and frame flag are reset so a rewind starts on a fresh

@@ -30,6 +30,10 @@ Public Class CassetteTests
         Hector.Enregistre_K7 = False
         Assert.Equal(&HFF, CInt(IO.File.ReadAllBytes(Fichier).Last()))
         IO.File.Delete(Fichier)
+        ' Après l'enregistrement, les fronts de la sortie cassette ne sont plus gardés.
+        For b As Integer = 1 To 8
+            Periode(11, 128 - 11)
+        Next
     End Sub
 
 End Class
