@@ -96,7 +96,7 @@ Public Class Transfert
         Nb_Canaux = 1
 
         ' Inversion swaps which half of each bit cycle is positive.
-        If CheckPhase.Checked And Width >= 400 Then
+        If CheckPhase.Checked And Width > Largeur_Fermee Then
 
             Phase_on = -32000
             Phase_off = 32000
@@ -106,7 +106,7 @@ Public Class Transfert
         End If
 
 
-        If Width < 400 Or RadioButtonTimingS.Checked Then
+        If Width <= Largeur_Fermee Or RadioButtonTimingS.Checked Then
             ' Integer assignment rounds: 44100 × 1.5 / 1000 = 66.15 gives 66 samples, 0.4 ms gives
             ' 18 and 0.9 ms gives 40.
             timing_synchro = fe * 1.5 / 1000
@@ -134,7 +134,7 @@ Public Class Transfert
 
         ' on traduit la valeur en octect de bloc par bloc avec les champs 
 
-        If Width > 400 And CheckBR.Checked Then
+        If Width > Largeur_Fermee And CheckBR.Checked Then
             ' The gap loops run from 0 To the count, which writes count + 1 cycles, so 1 is taken
             ' off here. An entry of 4 gives 4 synchro cycles, and an entry of 1 or less is
             ' rejected.
@@ -148,7 +148,7 @@ Public Class Transfert
             interbloctime = 80
         End If
 
-        If Width > 400 Then
+        If Width > Largeur_Fermee Then
             InterblocFE = CDbl(TextBoxFE.Text) - 1
             If InterblocFE <= 0 Then
                 MsgBox("Nombre de cycle inter-bloc (type FE) n'est pas correct !", MsgBoxStyle.Critical, "Erreur sur le timing inter-bloc type FE")
@@ -160,7 +160,7 @@ Public Class Transfert
         End If
 
 
-        If Width > 400 Then
+        If Width > Largeur_Fermee Then
             Amorce = CDbl(TextBoxAmorce.Text) - 1
             If Amorce <= 0 Then
                 MsgBox("Nombre de cycle d'amorce n'est pas correct !", MsgBoxStyle.Critical, "Nombre de cycle d'amorce")
@@ -208,15 +208,16 @@ Public Class Transfert
             ' cpt counts bytes read. The progress bar is refreshed only when data grows.
             cpt = cpt + 1
 
-            ' on test si la matrice data doit être agrandi avec un buffer mémoire 150000 de plus
-            If Lon > (compteur_cycle - timing_1 * 8 * 2 - 1010 * timing_synchro) Then
+            ' on test si la matrice data doit être agrandi avec un buffer mémoire 150000 de plus, autant
+            ' de fois qu'il faut pour un octet et le plus long des blancs qui peut le suivre
+            While Lon > (compteur_cycle - timing_1 * 8 * 2 - (1010 + Math.Max(Amorce, Math.Max(interbloctime, InterblocFE))) * timing_synchro)
                 compteur_cycle = compteur_cycle + 150000
                 ReDim Preserve data(compteur_cycle + 1)
 
                 ProgressBar1.Value = cpt
 
                 System.Windows.Forms.Application.DoEvents()
-            End If
+            End While
             ' final du agrandissement matrice
 
 

@@ -31,13 +31,13 @@ Public Class TransfertTests
         Machine.Repond_Boite_Fichier(K7)
         f.Button1.PerformClick()
         f.btnSinusMono8.PerformClick()
-        f.Dispose()
         Dim Octets As Byte() = File.ReadAllBytes(Wav)
         File.Delete(K7) : File.Delete(Wav)
 
         ' 44100 Hz : synchro 1,5 ms = 66, zéro 0,4 ms = 18, un 0,9 ms = 40 échantillons.
-        ' Amorce de 768 cycles de synchro, les 16 bits, puis 11 zéros de fin ; rien d'autre.
-        Dim Attendu As New List(Of Integer)(Enumerable.Repeat(66, 768))
+        ' Options avancées cachées : amorce par défaut de 3001 cycles de synchro, les 16 bits, puis
+        ' 11 zéros de fin ; rien d'autre.
+        Dim Attendu As New List(Of Integer)(Enumerable.Repeat(66, 3001))
         For Each Octet As Integer In {2, &HA5}
             For b As Integer = 0 To 7
                 Attendu.Add(If((Octet >> b And 1) = 1, 40, 18))
@@ -48,6 +48,23 @@ Public Class TransfertTests
         ' L'en-tête annonce exactement les échantillons présents.
         Assert.Equal(Octets.Length - 44, BitConverter.ToInt32(Octets, 40))
         Assert.Equal(Octets.Length - 8, BitConverter.ToInt32(Octets, 4))
+
+        ' Blocs fixes (Forth) de 822 octets et amorce de 3000 cycles, pris dans les options : le
+        ' blanc de 3000 cycles suit chaque écran, le dernier compris.
+        Dim Forth As String = Path.ChangeExtension(K7, "for")
+        File.WriteAllBytes(Forth, Enumerable.Repeat(CByte(&HFF), 822 * 2).ToArray())
+        f.Button_option.PerformClick()
+        f.RadioForth.Checked = True
+        f.TextBoxAmorce.Text = "3000"
+        Machine.Repond_Boite_Fichier(Forth)
+        f.Button1.PerformClick()
+        f.btnSinusMono8.PerformClick()
+        f.Dispose()
+        Wav = Strings.Left(Forth, Forth.Length - 2) & "wav"
+        Dim Longueurs As List(Of Integer) = Cycles(File.ReadAllBytes(Wav))
+        File.Delete(Forth) : File.Delete(Wav)
+        Assert.Equal(3 * 3000, Longueurs.Where(Function(c) c = 66).Count())
+        Assert.Equal(2 * 822 * 8, Longueurs.Where(Function(c) c = 40).Count())
     End Sub
 
 End Class
