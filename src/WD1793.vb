@@ -112,8 +112,11 @@ Public Module WD1793
 
         ' *-* Force Interrupt *-*
         If (Cmd And &HF0) = &HD0 Then
-            ' This is recorded before the BUSY test, so it replaces a running transfer command.
+            ' This is taken before the BUSY test: it ends a running transfer command, so BUSY and
+            ' DRQ drop and the next command is taken.
             Actual_Commande = _FORCEINT
+            Put_Bit(Status, BUSY, False)
+            Put_Bit(Status, DRQ, False)
         End If
 
         ' While BUSY is set, every other command is ignored. BUSY is only set by Read sector,

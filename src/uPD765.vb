@@ -149,7 +149,7 @@ Public Module uPD765
     End Function
 
     ''' <summary>
-    ''' Indexed by the low 4 bits of the first byte, giving the total byte count. For example,
+    ''' Indexed by the low 5 bits of the first byte, giving the total byte count. For example,
     ''' &amp;H03 Specify takes 3, &amp;H06 Read data takes 9, &amp;H08 Sense interrupt takes 1 and
     ''' &amp;H0F Seek takes 3.
     ''' </summary>
@@ -183,15 +183,20 @@ Public Module uPD765
             Case &H11 : If Demande_Trace_FD Then Strg_FdC765 = Strg_FdC765 & "Scan equal" & vbCrLf
             Case &H19 : If Demande_Trace_FD Then Strg_FdC765 = Strg_FdC765 & "Scan low or equal" & vbCrLf
             Case &H1D : If Demande_Trace_FD Then Strg_FdC765 = Strg_FdC765 & "Scan high or equal" & vbCrLf
-            ' An unknown code queues a single result byte, ST0 = &H80.
             Case Else : If Demande_Trace_FD Then Strg_FdC765 = Strg_FdC765 & "Erreur sur commande passée !" & vbCrLf
-                ST0 = &H80
-                Status_uPD = State_uPD.Resultat
-                Main = &HC0
-                Result(0) = ST0
-                Nb_Resu = 1
-                Pointeur_ecriture = 0
         End Select
+
+        ' An unknown code, or one only traced above, is still in Execute with Main at &H80: it
+        ' queues a single result byte, ST0 = &H80.
+        If Status_uPD = State_uPD.Execute And Main = &H80 Then
+            ST0 = &H80
+            Status_uPD = State_uPD.Resultat
+            Main = &HC0
+            Result(0) = ST0
+            Nb_Resu = 1
+            Pointeur_ecriture = 0
+            Nb_cmd = 0
+        End If
 
     End Sub
 
@@ -201,9 +206,9 @@ Public Module uPD765
         If Status_uPD <> State_uPD.Commande Then Return
 
         Command(Nb_cmd) = Valeur
-        ' Only the low nibble selects the command, so the upper flag bits of the first byte are
-        ' ignored.
-        Cmd = Command(0) And &HF
+        ' The low 5 bits select the command (bit 4 for the scans), so the MT, MF and SK flag bits
+        ' of the first byte are ignored.
+        Cmd = Command(0) And &H1F
 
         If Demande_Trace_FD Then Strg_FdC765 = Strg_FdC765 & MainForm.Caractere_hex(Valeur) & " "
 
@@ -434,20 +439,31 @@ Public Module uPD765
 
     ''' <summary>
     ''' Stores one byte per NMI at the address given by H, C and R. A sector holds N*256 bytes,
-    ''' which matches the 512-byte slot in Adresse only when N = 2.
+    ''' which matches the 512-byte slot in Adresse only when N = 2. For Format a track, the bytes
+    ''' are the four ID bytes C, H, R and N of each of the SC sectors, and each sector is then
+    ''' filled with D.
     ''' </summary>
     Public Sub Ecriture_DMA(ByRef Octet As Byte)
 
         If Status_uPD <> State_uPD.Execute Then Return
 
-        If US = 0 Then
+        If Cmd = &HD Then
+            If Octet_Courant Mod 4 = 0 Then C = Octet
+            If Octet_Courant Mod 4 = 1 Then H = Octet
+            If Octet_Courant Mod 4 = 2 Then R = Octet
+            If Octet_Courant Mod 4 = 3 Then
+                For i As Integer = 0 To N * 256 - 1
+                    If US = 0 Then Fd0(Adresse(H, C, R, i, DiskA_type)) = D Else Fd1(Adresse(H, C, R, i, DiskB_type)) = D
+                Next
+            End If
+        ElseIf US = 0 Then
             Fd0(Adresse(H, C, R, Octet_Courant, DiskA_type)) = Octet
         Else
             Fd1(Adresse(H, C, R, Octet_Courant, DiskB_type)) = Octet
         End If
 
         Octet_Courant += 1
-        If Octet_Courant >= N * 256 Then
+        If Octet_Courant >= If(Cmd = &HD, SC * 4, N * 256) Then
             Octet_Courant = 0
             Status_uPD = State_uPD.Resultat
             Main = &HC0

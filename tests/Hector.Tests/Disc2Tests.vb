@@ -94,6 +94,39 @@ Public Class Disc2Tests
         Assert.Equal(&HC0, Disc2.inb(&H0))
         Assert.Equal(&H80, Disc2.inb(&H1))
         Assert.Equal(&H80, Disc2.inb(&H0))
+        Disc2.outb(&H1, &H4A)                   ' Read ID, non traité : même réponse
+        Disc2.outb(&H1, &H0)
+        Assert.Equal(&H80, Disc2.inb(&H1))
+        Disc2.outb(&H1, &H11)                   ' Scan equal : 9 octets de commande
+        Assert.Equal(&H80, Disc2.inb(&H0))
+        For i As Integer = 1 To 8
+            Disc2.outb(&H1, &H0)
+        Next
+        Assert.Equal(&H80, Disc2.inb(&H1))
+        Assert.Equal(&H80, Disc2.inb(&H0))
+    End Sub
+
+    <Fact>
+    Public Sub Format_D_Une_Piste_Remplit_Chaque_Secteur_Annonce()
+        Dim Nom As String = Nouvelle_Image()
+        Try
+            Dim f As MainForm = Machine.Demarre(0, 1)
+            f.Charge_Disque(0, Nom)
+            For Each b As Byte In {&H4D, 0, 2, 2, &H1B, &HE5}      ' Format : N = 2, SC = 2, D = E5
+                Disc2.outb(&H1, b)
+            Next
+            For Each b As Byte In {4, 0, 7, 2, 4, 0, 3, 2}        ' C, H, R, N de chaque secteur
+                Disc2.outb(&H2, b)
+            Next
+            Assert.Equal(&HC0, Disc2.inb(&H0))
+            For Each s As Integer In {3, 7}
+                Assert.True(uPD765.Fd0.Skip(4 * Piste_Octets + s * 512).Take(512).All(Function(b) b = &HE5))
+            Next
+            Assert.Equal(CByte((4 + 6 + 511) And &HFF), uPD765.Fd0(4 * Piste_Octets + 7 * 512 - 1))
+            Assert.Equal(0, Disc2.inb(&H1))                         ' ST0
+        Finally
+            File.Delete(Nom)
+        End Try
     End Sub
 
 End Class

@@ -73,6 +73,13 @@ Public Class WD1793Tests
         Assert.Equal(0, Hector.inb(4) And 1)
         Seek(5)
         Assert.Equal(5, Piste())
+        Commande(&HD0)                                         ' Force Interrupt au repos
+        Commande(&H80)
+        Hector.inb(7)
+        Commande(&HD0)                                         ' Force Interrupt en plein transfert
+        Assert.Equal(0, Hector.inb(4) And 3)                   ' ni BUSY ni DRQ
+        Seek(6)
+        Assert.Equal(6, Piste())
     End Sub
 
     <Fact>
