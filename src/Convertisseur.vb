@@ -141,7 +141,12 @@ Public Class Convertisseur
         Else
             IMG2 = 0
         End If
-        fvid = New System.IO.FileStream(CheminDest + "/" + TNomFile.Text + "." + TNomExt.Text, IO.FileMode.Create)
+        Try
+            fvid = New System.IO.FileStream(CheminDest + "/" + TNomFile.Text + "." + TNomExt.Text, IO.FileMode.Create)
+        Catch
+            FichierSon.Close()
+            Throw
+        End Try
         If Mode_BR Then
             Adr = 2052
             code(0) = 0
@@ -162,6 +167,8 @@ Public Class Convertisseur
         Seuil_Frag = NumericFrag.Value
         Seuil_Remp = NumericRemp.Value
         NEW_PIC = True
+        ' A split last frame of a previous film leaves Y_Old past 0: this film starts at the top.
+        Y_Old = 0
         ' The palette starts all black, so the first frame is matched against black entries.
         For Couleur As Integer = 0 To 3
             Palette(Couleur).R = 0
@@ -181,6 +188,7 @@ Public Class Convertisseur
             bd = bm.LockBits(New Rectangle(0, 0, WidthBmp, HeightBmp), Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format24bppRgb)
             System.Runtime.InteropServices.Marshal.Copy(bd.Scan0, Pixel, 0, Pixel.Length)
             bm.UnlockBits(bd)
+            If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = bm
             Application.DoEvents()
             If Not CheckNb.Checked Then
@@ -325,9 +333,9 @@ Public Class Convertisseur
                     Grey(1) = Color(X + 1, Y, Pixel)
                     Grey(2) = Color(X + 2, Y, Pixel)
                     Grey(3) = Color(X + 3, Y, Pixel)
-                    ' NEW_PIC forces every group of the first frame to be sent. After that, only
-                    ' groups whose four codes differ from ColorCode, the copy of what was last
-                    ' sent, produce records.
+                    ' NEW_PIC forces every group of the first frame to be sent, down to its last
+                    ' row when it is split. After that, only groups whose four codes differ from
+                    ' ColorCode, the copy of what was last sent, produce records.
                     If ColorCode(X, Y) <> Grey(0) Or ColorCode(X + 1, Y) <> Grey(1) Or ColorCode(X + 2, Y) <> Grey(2) Or ColorCode(X + 3, Y) <> Grey(3) Or NEW_PIC Then
                         Nb_Modif += 1
                         ColorCode(X + 0, Y) = Grey(0)
@@ -395,7 +403,7 @@ Public Class Convertisseur
                     End If
                 Next X
                 If Nb_Modif >= Seuil_Frag Then
-                    If Nb_Modif > 0 Then
+                    If Nb_Modif <= 0 Then
                         Nb_Modif -= 1
                     Else
                         Y_Old = Y
@@ -429,7 +437,7 @@ Public Class Convertisseur
                 Octet = Buffer(Pos)
                 Buffer(Pos) += Pop_Son_Video()
             Next Pos
-            NEW_PIC = False
+            If Y_Old = 0 Then NEW_PIC = False
             Nb_Remp = Nb_Modif
             fvid.Write(Buffer, 0, Index_Buff)
             Index_Buff = 0
@@ -456,11 +464,12 @@ Public Class Convertisseur
     Public Function Gris(ByVal xg As Integer, ByVal yg As Integer, ByRef Tbl_Pixel As Byte()) As Byte
         Dim cc, Lb, Lv, Lr As Integer
         cc = Tbl_Pixel(xg * 3 + yg * stride)
-        Lr = Tbl_Pixel(xg * 3 + 1 + yg * stride)
-        Lv = Tbl_Pixel(xg * 3 + 2 + yg * stride)
-        ' The weights 76, 151 and 28 apply to bytes 0, 1 and 2 and sum to 255, so Lb ranges over
-        ' 0..254 (white: 65025 >> 8 = 254). In black-and-white mode only codes 0 and 2 are used.
-        Lb = (((76 * cc) + (151 * (Lr)) + (28 * (Lv))) >> 8)
+        Lv = Tbl_Pixel(xg * 3 + 1 + yg * stride)
+        Lr = Tbl_Pixel(xg * 3 + 2 + yg * stride)
+        ' Bytes 0, 1 and 2 are blue, green and red (Format24bppRgb). The weights 76, 151 and 28
+        ' apply to red, green and blue and sum to 255, so Lb ranges over 0..254 (white: 65025 >> 8
+        ' = 254). In black-and-white mode only codes 0 and 2 are used.
+        Lb = (((76 * Lr) + (151 * (Lv)) + (28 * (cc))) >> 8)
         If Lb > Gamma Then Gris = 2 Else Gris = 0
     End Function
 
@@ -547,9 +556,9 @@ Public Class Convertisseur
             CheminListBMP = "Définissez le répertoire !"
         End If
         LabelListBMP.Text = CheminListBMP
+        If IO.File.Exists(My.Settings.Fichier_SND) Then Name_Hec = My.Settings.Fichier_SND
         LabelHec.Text = Name_Hec
         LabelHec2.Text = Name_Hec
-        My.Settings.Fichier_SND = Name_Hec
     End Sub
     Private Sub Convertisseur_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         MAJ_Param()
@@ -596,7 +605,7 @@ Public Class Convertisseur
         ' Shell starts the chosen tool with its arguments and waits, so the form stays blocked
         ' until the tool ends. The tool writes img00001.bmp onward at 10 frames per second, at
         ' most 5000, which are the names Button1_Click reads.
-        File_Conv = CheminFFMPEG + " " + Command
+        File_Conv = Chr(34) + CheminFFMPEG + Chr(34) + " " + Command
         Shell(File_Conv, AppWinStyle.NormalFocus, True)
     End Sub
 
@@ -707,8 +716,9 @@ Public Class Convertisseur
             Exit Sub
         End If
         FichierSonSon = New System.IO.FileStream(Name_Wav, System.IO.FileMode.Open)
-        ' Number of output samples: the source samples after byte 60 times the rate ratio.
-        Accumulated = (FichierSonSon.Length - 60) * NbSample
+        ' Number of output samples: the source samples after byte 60 times the rate ratio, rounded
+        ' down (rounded up, the last sample would read bytes past the end of the file).
+        Accumulated = Int((FichierSonSon.Length - 60) * NbSample)
         ProgressBar1.Maximum = (Accumulated / 100)
         ' Reading starts at byte 60 of the WAV, and each byte is one sample. Output is also
         ' written from position 60.
@@ -731,7 +741,7 @@ Public Class Convertisseur
             Compteur = 0
             ' VariableSon carries the fractional remainder forward, so the number of bytes
             ' averaged varies (2, 3, 3, ...) to hold the rate ratio over time.
-            While (VariableSon < 1 Or Compteur > 50)
+            While (VariableSon < 1 And Compteur <= 50)
                 SON = SON + Pop_Son()
                 VariableSon = VariableSon + NbSample
                 Compteur = Compteur + 1
