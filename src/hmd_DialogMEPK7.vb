@@ -12,16 +12,21 @@ Public Class hmd_DialogMEPK7
 
     Private Sub TextBox1_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextNom.TextChanged
         If (TextNom.Text.Length > 8) Then
-            ' Right keeps the last 8 characters: "ABCDEFGHI" becomes "BCDEFGHI". Setting Text
-            ' re-enters this handler, which then stops at length 8.
-            TextNom.Text = Microsoft.VisualBasic.Right(TextNom.Text, 8)
+            ' Left keeps the first 8 characters: "ABCDEFGHI" becomes "ABCDEFGH". Setting Text
+            ' re-enters this handler, which then stops at length 8, and moves the caret to the
+            ' start, so it is put back where the user typed.
+            Dim Curseur As Integer = TextNom.SelectionStart
+            TextNom.Text = Microsoft.VisualBasic.Left(TextNom.Text, 8)
+            TextNom.SelectionStart = Curseur
         End If
     End Sub
 
     Private Sub TextExt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextExt.TextChanged
         If (TextExt.Text.Length > 3) Then
-            ' Same rule with 3 characters: "EXEC" becomes "XEC".
-            TextExt.Text = Microsoft.VisualBasic.Right(TextExt.Text, 3)
+            ' Same rule with 3 characters: "EXEC" becomes "EXE".
+            Dim Curseur As Integer = TextExt.SelectionStart
+            TextExt.Text = Microsoft.VisualBasic.Left(TextExt.Text, 3)
+            TextExt.SelectionStart = Curseur
         End If
     End Sub
 

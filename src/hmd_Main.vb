@@ -2,7 +2,7 @@ Public Class hmd_Main
     Dim hmd_name As String
     ''' <summary>
     ''' Whole disc image, 645120 bytes: 70 tracks x 2 faces x 9 sectors x 512 bytes. Opening a file
-    ''' resizes it to that file's length.
+    ''' resizes it to that file's length; a new disc gives it back its 645120 bytes.
     ''' </summary>
     Dim Entire_File(645119) As Byte
     Dim K7(654336) As Byte
@@ -63,17 +63,19 @@ Public Class hmd_Main
         RichTextBox1.Clear()
         Cpt = 0
         Hex = "" : Ascii = ""
-        ' *** dump du disque ***
-        For i = Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 0) To Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 511)
-            Hex += Caractere_hex(Entire_File(i)) + " "
-            Ascii += Caractere_char(Entire_File(i))
-            Cpt += 1
-            If Cpt = 16 Then
-                RichTextBox1.Text = RichTextBox1.Text + Caractere_hex(i / 16 - 1) + "-" + Hex + " " + Ascii + vbCrLf
-                Cpt = 0
-                Hex = "" : Ascii = ""
-            End If
-        Next
+        ' *** dump du disque *** (none for a sector outside the image: sector 0, track past the end)
+        If Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 0) >= 0 And Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 511) <= UBound(Entire_File) Then
+            For i = Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 0) To Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 511)
+                Hex += Caractere_hex(Entire_File(i)) + " "
+                Ascii += Caractere_char(Entire_File(i))
+                Cpt += 1
+                If Cpt = 16 Then
+                    RichTextBox1.Text = RichTextBox1.Text + Caractere_hex(i / 16 - 1) + "-" + Hex + " " + Ascii + vbCrLf
+                    Cpt = 0
+                    Hex = "" : Ascii = ""
+                End If
+            Next
+        End If
         ' *** visu du directory ***
         RichTextBox2.Clear()
         For Face As Integer = 0 To 1      ' Les differentes faces
@@ -172,7 +174,11 @@ Public Class hmd_Main
         Dim Offset As Integer
         Offset = Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), Val(TextBoxOffset.Text))
         Resultat.Text = Hex(Offset)
-        ' Empty or non-numeric boxes read as 0 through Val.
+        ' Empty or non-numeric boxes read as 0 through Val; a byte outside the image is refused.
+        If Offset < 0 Or Offset > UBound(Entire_File) Then
+            MsgBox("Secteur hors de la disquette")
+            Exit Sub
+        End If
         Value.Text = Hex(Entire_File(Offset))
         Affiche_data()
     End Sub
@@ -231,10 +237,12 @@ Public Class hmd_Main
             Exit Sub
         End If
 
-        ' Requires a buffer of at least 645120 bytes. Bytes 0-1535 (face 0, sectors 1-3 of track
-        ' 0) and 4608-6144 (the same area on face 1) become 0. Everything else becomes 0xE5.
+        ' The buffer gets its 645120 bytes back (opening a file may have resized it). Bytes 0-1535
+        ' (face 0, sectors 1-3 of track 0) and 4608-6143 (the same area on face 1) become 0.
+        ' Everything else becomes 0xE5.
+        ReDim Entire_File(645119)
         For i As Integer = 0 To 645119
-            If (i < Position(0, 0, 3, 512)) Or (i >= Position(1, 0, 1, 0) And (i <= Position(1, 0, 3, 512))) Then
+            If (i < Position(0, 0, 3, 512)) Or (i >= Position(1, 0, 1, 0) And (i < Position(1, 0, 3, 512))) Then
                 Entire_File(i) = &H0
             Else
                 Entire_File(i) = &HE5
@@ -345,7 +353,7 @@ Public Class hmd_Main
         ' The block type is the last byte of each block, data(Long_Bloc).
         Do
             Lit_Bloc_K7()           ' lit un bloc de K7 dans le buffer data()
-            If index_k7 = 0 Then Add_Com("TOL Cassette :")
+            If index_k7 = Long_Bloc + 1 Then Add_Com("TOL Cassette :") ' first block just read
             Add_Com(vbCrLf)
             Add_Com(Caractere_hex4(index_k7 - 6))
             Add_Com("  ")
@@ -435,7 +443,8 @@ Public Class hmd_Main
 
     ''' <summary>
     ''' Writes one byte at the cursor. When the offset has reached 512, it resets to 0 and calls
-    ''' cherche_secteur first, so a block is taken only for a byte that goes in it.
+    ''' cherche_secteur first, so a block is taken only for a byte that goes in it. With no free
+    ''' block left (Sector_C 0), the byte is not written.
     ''' </summary>
     Private Sub Ecrit_octet(ByVal Value As Byte)
 
@@ -444,6 +453,7 @@ Public Class hmd_Main
             Offset_C = 0
             cherche_secteur()
         End If
+        If Sector_C = 0 Then Exit Sub
         Adresse = Position(Face_C, Piste_C, Sector_C, Offset_C)
         Entire_File(Adresse) = Value
         Offset_C += 1
@@ -465,6 +475,9 @@ Public Class hmd_Main
                 Exit Sub
             End If
         Next
+        ' No free block left: Sector_C 0 stops the writing.
+        MsgBox("plus de place sur cette face ")
+        Sector_C = 0
     End Sub
 
     Private Sub Met_Nom()
@@ -487,10 +500,10 @@ Public Class hmd_Main
                 Octet = Entire_File(Position(Face_C, 0, 2, Pos_Dir - 256))
             End If
         Loop Until A >= 52 Or Octet = &H0
-        ' With no free entry, End closes the whole application before anything is written.
+        ' With no free entry, nothing is written and NumFil stays 0, which stops the placement.
         If Octet <> 0 Then
             MsgBox("pas de place pour un nom sur cette face ")
-            End
+            Exit Sub
         Else    ' *** on met le nom sur le disque ***
             ' Entry 0 gets number 53 and entry 52 gets number 1.
             NumFil = 53 - A
@@ -521,11 +534,11 @@ Public Class hmd_Main
 
         ' Records go first, then payload, through the same cursor, so they share one continuous
         ' run of sectors.
-        For i As Integer = 0 To Pt_DOL - 2
+        For i As Integer = 0 To Pt_DOL - 1
             Ecrit_octet(Dol(i))
 
         Next
-        For i As Integer = 0 To Pt_DATA
+        For i As Integer = 0 To Pt_DATA - 1
             Ecrit_octet(Data_Disc(i))
 
         Next
@@ -553,6 +566,7 @@ Public Class hmd_Main
         Pt_DATA = 0
         ' *** on met le nom sur la disquette
         Met_Nom()
+        If NumFil = 0 Then Exit Sub
 
         ' ** on lit Le fichier K7 et génère un fichier DOL
         Lit_K7()
