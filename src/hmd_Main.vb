@@ -64,7 +64,8 @@ Public Class hmd_Main
         Cpt = 0
         Hex = "" : Ascii = ""
         ' *** dump du disque *** (none for a sector outside the image: sector 0, track past the end)
-        If Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 0) >= 0 And Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 511) <= UBound(Entire_File) Then
+        Dim Debut As Integer = Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 0)
+        If Debut >= 0 And Debut + 511 <= UBound(Entire_File) Then
             For i = Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 0) To Position(Val(TextBoxFace.Text), Val(TextBoxPiste.Text), Val(TextBoxSector.Text), 511)
                 Hex += Caractere_hex(Entire_File(i)) + " "
                 Ascii += Caractere_char(Entire_File(i))
