@@ -1,4 +1,3 @@
-Imports SharpDX.DirectSound
 Partial Public Class Z80
 
 

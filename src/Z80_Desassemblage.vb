@@ -1,5 +1,4 @@
 Option Explicit On
-Imports SharpDX.DirectSound
 
 Partial Public Class Z80
 

@@ -1,6 +1,3 @@
-Imports System
-Imports Microsoft.VisualBasic
-
 Partial Public Class Z80
 
     'Pour les operations avec ID
