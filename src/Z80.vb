@@ -63,7 +63,7 @@ Partial Public Class Z80
    Private Function Caractere_char(ByRef A As Byte) As String
       Dim At As String
       ' Only codes 33 to 121 are shown as characters. Any other code is shown as ".".
-      If A > F_5 And A < &H7A Then '"z"
+      If A > &H20 And A < &H7A Then '"z"
          At = Chr(A)
       Else
          At = "."

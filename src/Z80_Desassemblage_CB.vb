@@ -1,8 +1,6 @@
 Partial Public Class Z80
     ''' <summary>
-    ''' These are the bit positions of the S, 5, Z and H flags in the flag register. Desa_cb also
-    ''' uses them as plain masks for opcode bits 7, 5, 6 and 4, with literal &amp;H8, &amp;H4 and
-    ''' &amp;H2 for bits 3 to 1. Changing any value here would change how Desa_cb decodes opcodes.
+    ''' These are the bit masks of the S, 5, Z and H flags in the flag register.
     ''' </summary>
     Public Const F_H As Integer = &H10
     Public Const F_5 As Integer = &H20
@@ -74,12 +72,12 @@ Partial Public Class Z80
         ' SET. Bits 5..3 then give the bit number, or the shift kind in group 00. For example,
         ' &H5E is 0101 1110: bit 7 clear, bit 6 set (BIT), bit 5 clear, bit 4 set. It reaches the
         ' Select below "0,1,0,1" and comes out as BIT 3,(HL).
-        If (op And F_S) Then                                     ' 1,X,X,X,X,X,X,X
+        If (op And &H80) Then                                    ' 1,X,X,X,X,X,X,X
             ' When bit 7 is set, bit 6 separates SET (1) from RES (0). Each test after this halves
             ' the remaining range.
-            If (op And F_Z) Then                                ' 1,1,X,X,X,X,X,X
-                If (op And F_5) Then                           ' 1,1,1,X,X,X,X,X
-                    If (op And F_H) Then                      ' 1,1,1,1,X,X,X,X
+            If (op And &H40) Then                               ' 1,1,X,X,X,X,X,X
+                If (op And &H20) Then                          ' 1,1,1,X,X,X,X,X
+                    If (op And &H10) Then                     ' 1,1,1,1,X,X,X,X
                         If (op And &H8) Then                 ' 1,1,1,1,1,X,X,X
                             If (op And &H4) Then            ' 1,1,1,1,1,1,X,X
                                 If (op And &H2) Then       ' 1,1,1,1,1,1,1,X
@@ -151,7 +149,7 @@ Partial Public Class Z80
                         End Select
                     End If
                 Else                                         ' 1,1,0,X,X,X,X,X
-                    If (op And F_H) Then                    ' 1,1,0,1,X,X,X,X
+                    If (op And &H10) Then                   ' 1,1,0,1,X,X,X,X
                         ' Bits 7..4 are 1101, so the sixteen cases hold SET 2 and SET 3.
                         Select Case op
                             Case &HD0 : Desa_cb = " SET    2,B"
@@ -204,8 +202,8 @@ Partial Public Class Z80
             Else                        ' 1,0,X,X,X,X,X,X
                 ' When bit 7 is set and bit 6 is clear, every opcode is RES. Bit 5 separates bit
                 ' numbers 4 to 7 from 0 to 3.
-                If (op And F_5) Then                           ' 1,0,1,X,X,X,X,X
-                    If (op And F_H) Then                      ' 1,0,1,1,X,X,X,X
+                If (op And &H20) Then                          ' 1,0,1,X,X,X,X,X
+                    If (op And &H10) Then                     ' 1,0,1,1,X,X,X,X
                         ' Bits 7..4 are 1011, so the sixteen cases hold RES 6 and RES 7.
                         Select Case op
                             Case &HB0 : Desa_cb = " RES    6,B"
@@ -269,7 +267,7 @@ Partial Public Class Z80
                         End If
                     End If
                 Else                                         ' 1,0,0,X,X,X,X,X
-                    If (op And F_H) Then                      ' 1,0,0,1,X,X,X,X
+                    If (op And &H10) Then                     ' 1,0,0,1,X,X,X,X
                         ' Bits 7..4 are 1001, so the sixteen cases hold RES 2 and RES 3.
                         Select Case op
                             Case &H90 : Desa_cb = " RES    2,B"
@@ -316,9 +314,9 @@ Partial Public Class Z80
             End If
         Else                            ' 0,X,X,X,X,X,X,X
             ' When bit 7 is clear, bit 6 separates BIT (1) from the rotate and shift group (0).
-            If (op And F_Z) Then                                ' 0,1,X,X,X,X,X,X
-                If (op And F_5) Then                           ' 0,1,1,X,X,X,X,X
-                    If (op And F_H) Then                      ' 0,1,1,1,X,X,X,X
+            If (op And &H40) Then                               ' 0,1,X,X,X,X,X,X
+                If (op And &H20) Then                          ' 0,1,1,X,X,X,X,X
+                    If (op And &H10) Then                     ' 0,1,1,1,X,X,X,X
                         If (op And &H8) Then                  ' 0,1,1,1,1,X,X,X
                             ' In the bit-7 BIT group (&H78 to &H7F), bits 2 and 1 pick a pair of
                             ' operands and the final compare picks one of the pair.
@@ -416,7 +414,7 @@ Partial Public Class Z80
                         End If
                     End If
                 Else                                              '0,1,0,X,X,X,X,X
-                    If (op And F_H) Then                          '0,1,0,1,X,X,X,X
+                    If (op And &H10) Then                         '0,1,0,1,X,X,X,X
                         ' Bits 7..4 are 0101, so the sixteen cases hold BIT 2 and BIT 3.
                         Select Case op
                             Case &H50 : Desa_cb = " BIT    2,B"
@@ -489,7 +487,7 @@ Partial Public Class Z80
             Else                                    '0,0,X,X,X,X,X,X
                 ' In the rotate and shift group, bit 5 separates the shifts (&H20 to &H3F) from
                 ' the rotates (&H00 to &H1F).
-                If (op And F_5) Then                           ' 0,0,1,X,X,X,X,X
+                If (op And &H20) Then                          ' 0,0,1,X,X,X,X,X
                     ' Neither bit 4 nor bit 3 is tested before this Select, so it lists four shift
                     ' kinds of eight opcodes each, in opcode order.
                     Select Case op
@@ -530,7 +528,7 @@ Partial Public Class Z80
                 Else                                            ' 0,0,0,X,X,X,X,X
                     ' Among the rotates, bit 4 separates RL and RR (&H10 to &H1F) from RLC and RRC
                     ' (&H00 to &H0F). Bit 3 then separates the right rotate from the left one.
-                    If (op And F_H) Then                            ' 0,0,0,1,X,X,X,X
+                    If (op And &H10) Then                           ' 0,0,0,1,X,X,X,X
                         If (op And &H8) Then                    ' 0,0,0,1,1,X,X,X
                             ' In the RR group (&H18 to &H1F), bits 2 and 1 pick the operand pair.
                             If (op And &H4) Then                   '0,0,0,1,1,1,X,X

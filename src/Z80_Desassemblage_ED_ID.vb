@@ -15,16 +15,16 @@ Partial Public Class Z80
         Desa_ed = " code ED non trouvé"
 
         ' Codes &H80 to &HFF take the fin_ed branch.
-        If (Valeur And F_S) Then GoTo fin_ed
+        If (Valeur And &H80) Then GoTo fin_ed
         ' Codes &H00 to &H3F all give NOP text and consume no further bytes.
-        If (Valeur And F_Z) = 0 Then
+        If (Valeur And &H40) = 0 Then
             Desa_ed = " NOP   "
             Exit Function
         End If
         ' The order of these tests fixes which label handles a code. For example, &H4B has bits 6,
         ' 3, 1 and 0 set, so it reaches ED_08, skips ED_0C, and becomes LD BC,(nn).
-        If (Valeur And F_5) Then GoTo ED_20
-        If (Valeur And F_H) Then GoTo ED_10
+        If (Valeur And &H20) Then GoTo ED_20
+        If (Valeur And &H10) Then GoTo ED_10
         If (Valeur And 8) Then GoTo ED_08
         If (Valeur And 4) Then GoTo ED_04
         ' Only &H40 and &H41 get this far. Each leaf tests the even code, so the odd code takes
@@ -167,7 +167,7 @@ ED_1C:
 ' decoded by a Select Case.
 ED_20:
         '*********************************************************************
-        If (Valeur And F_H) Then GoTo ED_30
+        If (Valeur And &H10) Then GoTo ED_30
         If (Valeur And 8) Then GoTo ED_28
         Select Case Valeur
             Case &H60
@@ -260,9 +260,9 @@ ED_38:
         Exit Function
 fin_ed:
         '*********************************************************************
-        If (Valeur And F_Z) Then GoTo ED_C0
+        If (Valeur And &H40) Then GoTo ED_C0
         ' Codes &H80 to &H9F give NOP text.
-        If (Valeur And F_5) = 0 Then
+        If (Valeur And &H20) = 0 Then
             Desa_ed = " NOP"
             Exit Function
         End If

@@ -586,8 +586,8 @@ Partial Public Class Z80
         ex_af_af()
         regIX = 0
         regIY = 0
-        intR = F_S
-        intRTemp = F_S
+        intR = &H80
+        intRTemp = &H80
         intI = 0
         intIFF1 = 0
         intIFF2 = 0
