@@ -298,9 +298,9 @@ Partial Public Class Z80
         ' any flag is derived from it.
         ans = (ans * 2) And &HFF
         ' Sign, bit 3 and bit 5 all copy bits of the shifted result, not of the input.
-        fS = IIf((ans And &H80) <> 0, -1, 0)
-        f3 = IIf((ans And &H8) <> 0, -1, 0)
-        f5 = IIf((ans And &H20) <> 0, -1, 0)
+        fS = IIf((ans And F_S) <> 0, -1, 0)
+        f3 = IIf((ans And F_3) <> 0, -1, 0)
+        f5 = IIf((ans And F_5) <> 0, -1, 0)
         fZ = IIf(ans = 0, -1, 0)
         ' Parity must have an entry for every index from 0 to 255, because ans is always within
         ' that range at this point.

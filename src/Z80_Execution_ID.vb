@@ -488,10 +488,10 @@ Partial Public Class Z80
         fZ = CInt((b And F_Z) <> 0)
         f5 = CInt((b And F_5) <> 0)
         fH = CInt((b And F_H) <> 0)
-        f3 = CInt((b And &H8) <> 0)
-        fPV = CInt((b And &H4) <> 0)
-        fN = CInt((b And &H2) <> 0)
-        fC = CInt((b And &H1) <> 0)
+        f3 = CInt((b And F_3) <> 0)
+        fPV = CInt((b And F_PV) <> 0)
+        fN = CInt((b And F_N) <> 0)
+        fC = CInt((b And F_C) <> 0)
     End Sub
 
     Public Sub setH(ByVal l As Integer)
@@ -507,7 +507,7 @@ Partial Public Class Z80
         Dim myfN As Integer = CInt((ans And &H1L) <> 0L) '8bit
         ans = TabMemAddrDiv2(ans) Or (ans And F_S)
         fS = CInt((ans And F_S) <> 0) '8bit
-        f3 = CInt((ans And &H8) <> 0) '8bit
+        f3 = CInt((ans And F_3) <> 0) '8bit
         f5 = CInt((ans And F_5) <> 0) '8bit
         fZ = CInt(ans = 0) '8bit
         fPV = Parity(ans)
@@ -522,7 +522,7 @@ Partial Public Class Z80
         Dim myfN As Integer = CInt((ans And &H1L) <> 0L) '8bit
         ans = TabMemAddrDiv2(ans)
         fS = CInt((ans And F_S) <> 0) '8bit
-        f3 = CInt((ans And &H8) <> 0) '8bit
+        f3 = CInt((ans And F_3) <> 0) '8bit
         f5 = CInt((ans And F_5) <> 0) '8bit
         fZ = CInt(ans = 0) '8bit
         fPV = Parity(ans)
@@ -537,7 +537,7 @@ Partial Public Class Z80
         Dim myfN As Integer = CInt((ans And F_S) <> 0L) '8bit
         ans = (ans * 2 Or 1) And &HFF&
         fS = CInt((ans And F_S) <> 0) '8bit
-        f3 = CInt((ans And &H8) <> 0) '8bit
+        f3 = CInt((ans And F_3) <> 0) '8bit
         f5 = CInt((ans And F_5) <> 0) '8bit
         fZ = CInt(ans = 0) '8bit
         fPV = Parity(ans)
@@ -552,7 +552,7 @@ Partial Public Class Z80
         Dim ns As Integer = ao - b '16bit
         Dim ans As Integer = ns And &HFF& '8bit
         fS = CInt((ans And F_S) <> 0) '8bit
-        f3 = CInt((ans And &H8) <> 0) '8bit
+        f3 = CInt((ans And F_3) <> 0) '8bit
         f5 = CInt((ans And F_5) <> 0) '8bit
         fZ = CInt(ans = 0) '8bit
         fC = CInt((ns And &H100&) <> 0L) '1bit
@@ -565,7 +565,7 @@ Partial Public Class Z80
     Public Sub xor_a(ByVal b As Integer)
         regA = (regA Xor b) And &HFF&
         fS = CInt((regA And F_S) <> 0)
-        f3 = CInt((regA And &H8) <> 0) '1bit
+        f3 = CInt((regA And F_3) <> 0) '1bit
         f5 = CInt((regA And F_5) <> 0) '1bit
         fH = 0
         fPV = Parity(regA)
