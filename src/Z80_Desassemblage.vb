@@ -9,7 +9,7 @@ Partial Public Class Z80
         ' twice or skipping one would put the rest of the listing on the wrong bytes. The code
         ' must be 0-255, otherwise no case matches and desa is returned as Nothing.
         Dim code As Integer = nxtpcb()
-        Dim tmpo As Integer
+        Dim deplacement As Integer
 
             ' The outer cases split on the high nibble and the inner cases on the low nibble. The
             ' ranges do not overlap, so the order of the blocks does not matter. Within each block
@@ -318,18 +318,18 @@ Partial Public Class Z80
                 Case &H20 To &H2F ' 00 10 0000
                     Select Case code
                         Case &H20 : desa = " JR    NZ,"
-                            tmpo = nxtpcb()
+                            deplacement = nxtpcb()
                             ' The offset byte arrives as 0-255. Values above 127 are
                             ' two's-complement negatives, so subtracting 256 maps them to
                             ' -128..-1. For example, &HF0 = 240 becomes -16 and shows as a
                             ' backward jump.
-                            If tmpo > 127 Then tmpo = tmpo - 256
+                            If deplacement > 127 Then deplacement = deplacement - 256
                             ' The target is regPC plus the signed offset. This depends on regPC
                             ' already pointing past the offset byte when it is read here, because
                             ' the Z80 counts a relative jump from the instruction that follows JR.
                             ' Example: JR NZ at &H1000 with offset &HFE gives -2; regPC is &H1002
                             ' after the fetch, so the target is &H1000, the JR itself.
-                            desa = desa & Caractere_hex(tmpo) & " (" & Caractere_hex4(regPC + tmpo) & ")"
+                            desa = desa & Caractere_hex(deplacement) & " (" & Caractere_hex4(regPC + deplacement) & ")"
                         Case &H21 : desa = " LD    HL,"
                             desa = desa & Caractere_hex4(nxtpcw())
                         Case &H22 : desa = " LD    ("
@@ -341,9 +341,9 @@ Partial Public Class Z80
                             desa = desa & Caractere_hex(nxtpcb())
                         Case &H27 : desa = " DAA     "
                         Case &H28 : desa = " JR    Z,"
-                            tmpo = nxtpcb()
-                            If tmpo > 127 Then tmpo = tmpo - 256
-                            desa = desa & Caractere_hex(tmpo) & " (" & Caractere_hex4(regPC + tmpo) & ")"
+                            deplacement = nxtpcb()
+                            If deplacement > 127 Then deplacement = deplacement - 256
+                            desa = desa & Caractere_hex(deplacement) & " (" & Caractere_hex4(regPC + deplacement) & ")"
                         Case &H29 : desa = " ADD   HL,HL"
                         Case &H2A : desa = " LD    HL,("
                             desa = desa & Caractere_hex4(nxtpcw()) & ")"
@@ -357,9 +357,9 @@ Partial Public Class Z80
                 Case &H30 To &H3F ' 00 11 000
                     Select Case code
                         Case &H30 : desa = " JR    NC,"
-                            tmpo = nxtpcb()
-                            If tmpo > 127 Then tmpo = tmpo - 256
-                            desa = desa & Caractere_hex(tmpo) & " (" & Caractere_hex4(regPC + tmpo) & ")"
+                            deplacement = nxtpcb()
+                            If deplacement > 127 Then deplacement = deplacement - 256
+                            desa = desa & Caractere_hex(deplacement) & " (" & Caractere_hex4(regPC + deplacement) & ")"
                         Case &H31 : desa = " LD    SP,"
                             desa = desa & Caractere_hex4(nxtpcw())
                         Case &H32 : desa = " LD    ("
@@ -373,9 +373,9 @@ Partial Public Class Z80
                             desa = desa & Caractere_hex(nxtpcb())
                         Case &H37 : desa = " SCF     "
                         Case &H38 : desa = " JR    C,"
-                            tmpo = nxtpcb()
-                            If tmpo > 127 Then tmpo = tmpo - 256
-                            desa = desa & Caractere_hex(tmpo) & " (" & Caractere_hex4(regPC + tmpo) & ")"
+                            deplacement = nxtpcb()
+                            If deplacement > 127 Then deplacement = deplacement - 256
+                            desa = desa & Caractere_hex(deplacement) & " (" & Caractere_hex4(regPC + deplacement) & ")"
                         Case &H39 : desa = " ADD   HL,SP"
                         Case &H3A : desa = " LD    A,("
                             desa = desa & Caractere_hex4(nxtpcw()) & ")"
@@ -402,11 +402,11 @@ Partial Public Class Z80
                             desa = desa & Caractere_hex(nxtpcb())
                         Case &H17 : desa = " RLA     "
                         Case &H18 : desa = " JR    "
-                            tmpo = nxtpcb()
-                            If tmpo > 127 Then tmpo = tmpo - 256
+                            deplacement = nxtpcb()
+                            If deplacement > 127 Then deplacement = deplacement - 256
                             ' The unconditional JR uses the same sign conversion and the same rule
                             ' that regPC already points past the offset byte.
-                            desa = desa & Caractere_hex(tmpo) & " (" & Caractere_hex4(regPC + tmpo) & ")"
+                            desa = desa & Caractere_hex(deplacement) & " (" & Caractere_hex4(regPC + deplacement) & ")"
                         Case &H19 : desa = " ADD   HL,DE"
                         Case &H1A : desa = " LD    A,(DE)"
                         Case &H1B : desa = " DEC   DE"

@@ -504,7 +504,7 @@ Partial Public Class Z80
 
     Public Function sra(ByVal ans As Integer) As Integer
         'Arithmetic right shift
-        Dim myfN As Integer = CInt((ans And &H1L) <> 0L) '8bit
+        Dim retenue As Integer = CInt((ans And &H1L) <> 0L) '8bit
         ans = TabMemAddrDiv2(ans) Or (ans And F_S)
         fS = CInt((ans And F_S) <> 0) '8bit
         f3 = CInt((ans And F_3) <> 0) '8bit
@@ -513,13 +513,13 @@ Partial Public Class Z80
         fPV = Parity(ans)
         fH = 0
         fN = 0
-        fC = myfN '1bit
+        fC = retenue '1bit
         Return ans
     End Function
 
     Public Function srl(ByVal ans As Integer) As Integer
         'Logical right shift
-        Dim myfN As Integer = CInt((ans And &H1L) <> 0L) '8bit
+        Dim retenue As Integer = CInt((ans And &H1L) <> 0L) '8bit
         ans = TabMemAddrDiv2(ans)
         fS = CInt((ans And F_S) <> 0) '8bit
         f3 = CInt((ans And F_3) <> 0) '8bit
@@ -528,13 +528,13 @@ Partial Public Class Z80
         fPV = Parity(ans)
         fH = 0
         fN = 0
-        fC = myfN '1bit
+        fC = retenue '1bit
         Return ans
     End Function
 
     Public Function sls(ByVal ans As Integer) As Integer
         'Logical left shift
-        Dim myfN As Integer = CInt((ans And F_S) <> 0L) '8bit
+        Dim retenue As Integer = CInt((ans And F_S) <> 0L) '8bit
         ans = (ans * 2 Or 1) And &HFF&
         fS = CInt((ans And F_S) <> 0) '8bit
         f3 = CInt((ans And F_3) <> 0) '8bit
@@ -543,7 +543,7 @@ Partial Public Class Z80
         fPV = Parity(ans)
         fH = 0
         fN = 0
-        fC = myfN '1bit
+        fC = retenue '1bit
         Return ans
     End Function
 
