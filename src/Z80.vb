@@ -61,28 +61,22 @@ Partial Public Class Z80
 
 
    Private Function Caractere_char(ByRef A As Byte) As String
-      Dim At As String
       ' Only codes 33 to 121 are shown as characters. Any other code is shown as ".".
       If A > &H20 And A < &H7A Then '"z"
-         At = Chr(A)
+         Caractere_char = Chr(A)
       Else
-         At = "."
+         Caractere_char = "."
       End If
-      Caractere_char = At
 
    End Function
    Private Function Caractere_hex(ByRef A As String) As String
-      Dim At As String
       ' Pads to two digits, and a longer hex string keeps only its last two digits.
-      At = Right("00" & Hex(A), 2)
-      Caractere_hex = At
+      Caractere_hex = Right("00" & Hex(A), 2)
    End Function
 
 
    Private Function Caractere_hex4(ByRef A As String) As String
-      Dim At As String
-      At = Right("0000" & Hex(A), 4)
-      Caractere_hex4 = At
+      Caractere_hex4 = Right("0000" & Hex(A), 4)
    End Function
 
 

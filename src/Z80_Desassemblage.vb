@@ -49,7 +49,7 @@ Partial Public Class Z80
                             ' here, which leaves the rest of the instruction to desa_id.
                             regID = regIY
                             regID_Name = "IY"
-                            desa = "" & desa_id("IY")
+                            desa = desa_id("IY")
                         Case &HFE : desa = " CP    "
                             desa = desa & Caractere_hex(nxtpcb())
                         Case &HFF : desa = " RST    56"
@@ -76,7 +76,7 @@ Partial Public Class Z80
                             desa = desa & Caractere_hex4(nxtpcw())
                         ' Nothing after the ED prefix is read here, which leaves the second opcode
                         ' byte and any operands for Desa_ed to fetch.
-                        Case &HED : desa = "" & Desa_ed() ' function  desa_ed()
+                        Case &HED : desa = Desa_ed() ' function  desa_ed()
                         Case &HEE : desa = " XOR    "
                             desa = desa & Caractere_hex(nxtpcb())
                         Case &HEF : desa = " RST    40"
@@ -134,7 +134,7 @@ Partial Public Class Z80
                             desa = desa & Caractere_hex4(nxtpcw())
                         ' Nothing after the CB prefix is read here, which leaves the second opcode
                         ' byte for Desa_cb to fetch.
-                        Case &HCB : desa = "" & Desa_cb()
+                        Case &HCB : desa = Desa_cb()
                         Case &HCC : desa = " CALL  Z,"
                             desa = desa & Caractere_hex4(nxtpcw())
                         Case &HCD : desa = " CALL  "

@@ -582,7 +582,6 @@ ED_C0:
                 Return " DEC  PC ?? (desa_id)"
             Case &HCB
                 Dim CMD_ID_CB As String
-                desa_id = "oh"
                 ' In indexed CB instructions the displacement byte comes before the final opcode
                 ' byte. desa_id_d must therefore run before the nxtpcb below, and swapping the
                 ' calls would read the two bytes the wrong way round.
