@@ -18,14 +18,14 @@ Partial Public Class Z80
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H9 '[cc] ADD ID,BC
+            Case &H9 ' ADD ID,BC
                 regID = add16(regID, getBC)
                 CC = 4*3+3
             Case &HA, &HB, &HC, &HD, &HE, &HF, &H10, &H11, &H12, &H13, &H14, &H15, &H16, &H17, &H18
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H19 '[cc] ADD ID,DE
+            Case &H19 ' ADD ID,DE
                 regID = add16(regID, regDE)
                 CC = 4*3+3
             Case &H1A, &H1B, &H1C, &H1D, &H1E, &H1F
@@ -36,60 +36,60 @@ Partial Public Class Z80
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H21 '[cc] LD ID,nnnn
+            Case &H21 ' LD ID,nnnn
                 regID = nxtpcw
                 CC = 4*3+2
-            Case &H22 '[cc] LD (nnnn),ID
+            Case &H22 ' LD (nnnn),ID
                 pokew(nxtpcw, regID)
                 CC = 4*5
-            Case &H23 '[cc] INC ID
+            Case &H23 ' INC ID
                 regID = inc16(regID)
                 CC = 4*2+2
-            Case &H24 '[cc] INC IDH
+            Case &H24 ' INC IDH
                 setIDH(inc8(getIDH))
                 CC = 4*2+1
-            Case &H25 '[cc] DEC IDH
+            Case &H25 ' DEC IDH
                 setIDH(dec8(getIDH))
                 CC = 4*2+1
-            Case &H26 '[cc] LD IDH,nn
+            Case &H26 ' LD IDH,nn
                 setIDH(nxtpcb)
                 CC = 4*2+3
             Case &H27, &H28
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H29 '[cc] ADD ID,ID
+            Case &H29 ' ADD ID,ID
                 x = regID
                 regID = add16(x, x)
                 CC = 4*3+3
-            Case &H2A '[cc] LD ID,(nnnn)
+            Case &H2A ' LD ID,(nnnn)
                 regID = peekw(nxtpcw)
                 CC = 4*5
-            Case &H2B '[cc] DEC ID
+            Case &H2B ' DEC ID
                 regID = dec16(regID)
                 CC = 4*2+2
-            Case &H2C '[cc] INC IDL
+            Case &H2C ' INC IDL
                 setIDL(inc8(getIDL))
                 CC = 4*2+1
-            Case &H2D '[cc] DEC IDL
+            Case &H2D ' DEC IDL
                 setIDL(dec8(getIDL))
                 CC = 4*2+1
-            Case &H2E '[cc] LD IDL,nn
+            Case &H2E ' LD IDL,nn
                 setIDL(nxtpcb)
                 CC = 4*2+3
             Case &H2F, &H30, &H31, &H32, &H33
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H34 '[cc] INC (ID+d)
+            Case &H34 ' INC (ID+d)
                 x = id_d()
                 pokeb(x, inc8(peekb(x)))
                 CC = 4*5+3
-            Case &H35 '[cc] DEC (ID+d)
+            Case &H35 ' DEC (ID+d)
                 x = id_d()
                 pokeb(x, dec8(peekb(x)))
                 CC = 4*5+3
-            Case &H36 '[cc] LD (ID+d),nn
+            Case &H36 ' LD (ID+d),nn
                 x = id_d()
                 pokeb(x, nxtpcb)
                 CC = 4*4+3
@@ -97,7 +97,7 @@ Partial Public Class Z80
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H39 '[cc] ADD ID,SP
+            Case &H39 ' ADD ID,SP
                 regID = add16(regID, regSP)
                 CC = 4*3+3
             Case &H3A, &H3B, &H3C, &H3D, &H3E, &H3F
@@ -109,139 +109,139 @@ Partial Public Class Z80
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H44 '[cc] LD B,IDH
+            Case &H44 ' LD B,IDH
                 regB = getIDH
                 CC = 4*2+1
-            Case &H45 '[cc] LD B,IDL
+            Case &H45 ' LD B,IDL
                 regB = getIDL
                 CC = 4*2+1
-            Case &H46 '[cc] LD B,(ID+d)
+            Case &H46 ' LD B,(ID+d)
                 regB = peekb(id_d)
                 CC = 4*4+3
             Case &H47, &H48, &H49, &H4A, &H4B
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H4C '[cc] LD C,IDH
+            Case &H4C ' LD C,IDH
                 regC = getIDH
                 CC = 4*2+1
-            Case &H4D '[cc] LD C,IDL
+            Case &H4D ' LD C,IDL
                 regC = getIDL
                 CC = 4*2+1
-            Case &H4E '[cc] LD C,(ID+d)
+            Case &H4E ' LD C,(ID+d)
                 regC = peekb(id_d)
                 CC = 4*4+3
             Case &H4F, &H50, &H51, &H52, &H53
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H54 '[cc] LD D,IDH
+            Case &H54 ' LD D,IDH
                 setD(getIDH)
                 CC = 4*2+1
-            Case &H55 '[cc] LD D,IDL
+            Case &H55 ' LD D,IDL
                 setD(getIDL)
                 CC = 4*2+1
-            Case &H56 '[cc] LD D,(ID+d)
+            Case &H56 ' LD D,(ID+d)
                 setD(peekb(id_d))
                 CC = 4*4+3
             Case &H57, &H58, &H59, &H5A, &H5B
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H5C '[cc] LD E,IDH
+            Case &H5C ' LD E,IDH
                 setE(getIDH)
                 CC = 4*2+1
-            Case &H5D '[cc] LD E,IDL
+            Case &H5D ' LD E,IDL
                 setE(getIDL)
                 CC = 4*2+1
-            Case &H5E '[cc] LD E,(ID+d)
+            Case &H5E ' LD E,(ID+d)
                 setE(peekb(id_d))
                 CC = 4*4+3
             Case &H5F
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H60 '[cc] LD IDH,B
+            Case &H60 ' LD IDH,B
                 setIDH(regB)
                 CC = 4*2+1
-            Case &H61 '[cc] LD IDH,C
+            Case &H61 ' LD IDH,C
                 setIDH(regC)
                 CC = 4*2+1
-            Case &H62 '[cc] LD IDH,D
+            Case &H62 ' LD IDH,D
                 setIDH(getD)
                 CC = 4*2+1
-            Case &H63 '[cc] LD IDH,E
+            Case &H63 ' LD IDH,E
                 setIDH(getE)
                 CC = 4*2+1
-            Case &H64 '[cc] LD IDH,IDH
+            Case &H64 ' LD IDH,IDH
                 CC = 4*2+1
-            Case &H65 '[cc] LD IDH,IDL
+            Case &H65 ' LD IDH,IDL
                 setIDH(getIDL)
                 CC = 4*2+1
-            Case &H66 '[cc] LD H,(ID+d)
+            Case &H66 ' LD H,(ID+d)
                 setH(peekb(id_d))
                 CC = 4*4+3
 
-            Case &H67 '[cc] LD IDH,A
+            Case &H67 ' LD IDH,A
                 setIDH(regA)
                 CC = 4*2+1
-            Case &H68 '[cc] LD IDL,B
+            Case &H68 ' LD IDL,B
                 setIDL(regB)
                 CC = 4*2+1
-            Case &H69 '[cc] LD IDL,C
+            Case &H69 ' LD IDL,C
                 setIDL(regC)
                 CC = 4*2+1
-            Case &H6A '[cc] LD IDL,D
+            Case &H6A ' LD IDL,D
                 setIDL(getD)
                 CC = 4*2+1
-            Case &H6B '[cc] LD IDL,E
+            Case &H6B ' LD IDL,E
                 setIDL(getE)
                 CC = 4*2+1
-            Case &H6C '[cc] LD IDL,IDH
+            Case &H6C ' LD IDL,IDH
                 setIDL(getIDH)
                 CC = 4*2+1
-            Case &H6D '[cc] LD IDL,IDL
+            Case &H6D ' LD IDL,IDL
                 CC = 4*2+1
-            Case &H6E '[cc] LD L,(ID+d)
+            Case &H6E ' LD L,(ID+d)
                 setL(peekb(id_d))
                 CC = 4*4+3
-            Case &H6F '[cc] LD IDL,A
+            Case &H6F ' LD IDL,A
                 setIDL(regA)
                 CC = 4*2+1
-            Case &H70 '[cc] LD (ID+d),B
+            Case &H70 ' LD (ID+d),B
                 pokeb(id_d, regB)
                 CC = 4*4+3
-            Case &H71 '[cc] LD (ID+d),C
+            Case &H71 ' LD (ID+d),C
                 pokeb(id_d, regC)
                 CC = 4*4+3
-            Case &H72 '[cc] LD (ID+d),D
+            Case &H72 ' LD (ID+d),D
                 pokeb(id_d, getD)
                 CC = 4*4+3
-            Case &H73 '[cc] LD (ID+d),E
+            Case &H73 ' LD (ID+d),E
                 pokeb(id_d, getE)
                 CC = 4*4+3
-            Case &H74 '[cc] LD (ID+d),H
+            Case &H74 ' LD (ID+d),H
                 pokeb(id_d, getH)
                 CC = 4*4+3
-            Case &H75 '[cc] LD (ID+d),L
+            Case &H75 ' LD (ID+d),L
                 pokeb(id_d, getL)
                 CC = 4*4+3
             Case &H76
                 MsgBox("Unknown ID instruction " & oc & " at " & regPC)
-            Case &H77 '[cc] LD (ID+d),A
+            Case &H77 ' LD (ID+d),A
                 pokeb(id_d, regA)
                 CC = 4*4+3
             Case &H78, &H79, &H7A, &H7B
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H7C '[cc] LD A,IDH
+            Case &H7C ' LD A,IDH
                 regA = getIDH
                 CC = 4*2+1
-            Case &H7D '[cc] LD A,IDL
+            Case &H7D ' LD A,IDL
                 regA = getIDL
                 CC = 4*2+1
-            Case &H7E '[cc] LD A,(ID+d)
+            Case &H7E ' LD A,(ID+d)
                 regA = peekb(id_d)
                 CC = 4*4+3
             Case &H7F
@@ -249,63 +249,63 @@ Partial Public Class Z80
                 intRTemp -= 1
                 CC = 4
 
-                '[cc] ADD IDH
+                ' ADD IDH
             Case &H80, &H81, &H82, &H83
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H84 '[cc] ADD A,IDH
+            Case &H84 ' ADD A,IDH
                 add_a(getIDH)
                 CC = 4*2+1
-            Case &H85 '[cc] ADD A,IDL
+            Case &H85 ' ADD A,IDL
                 add_a(getIDL)
                 CC = 4*2+1
-            Case &H86 '[cc] ADD A,(ID+d)
+            Case &H86 ' ADD A,(ID+d)
                 add_a(peekb(id_d))
                 CC = 4*4+3
 
-                '[cc] ADC IDH
+                ' ADC IDH
             Case &H87, &H88, &H89, &H8A, &H8B
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H8C '[cc] ADC A,IDH
+            Case &H8C ' ADC A,IDH
                 adc_a(getIDH)
                 CC = 4*2+1
-            Case &H8D '[cc] ADC A,IDL
+            Case &H8D ' ADC A,IDL
                 adc_a(getIDL)
                 CC = 4*2+1
-            Case &H8E '[cc] ADC A,(ID+d)
+            Case &H8E ' ADC A,(ID+d)
                 adc_a(peekb(id_d))
                 CC = 4*4+3
 
-                '[cc] SUB IDH
+                ' SUB IDH
             Case &H8F, &H90, &H91, &H92, &H93
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H94 '[cc] SUB A,IDH
+            Case &H94 ' SUB A,IDH
                 sub_a(getIDH)
                 CC = 4*2+1
-            Case &H95 '[cc] SUB A,IDL
+            Case &H95 ' SUB A,IDL
                 sub_a(getIDL)
                 CC = 4*2+1
-            Case &H96 '[cc] SUB A,(ID+d)
+            Case &H96 ' SUB A,(ID+d)
                 sub_a(peekb(id_d))
                 CC = 4*4+3
 
-                '[cc] SBC IDH
+                ' SBC IDH
             Case &H97, &H98, &H99, &H9A, &H9B
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &H9C '[cc] SBC A,IDH
+            Case &H9C ' SBC A,IDH
                 sbc_a(getIDH)
                 CC = 4*2+1
-            Case &H9D '[cc] SBC A,IDL
+            Case &H9D ' SBC A,IDL
                 sbc_a(getIDL)
                 CC = 4*2+1
-            Case &H9E '[cc] SBC A,(ID+d)
+            Case &H9E ' SBC A,(ID+d)
                 sbc_a(peekb(id_d))
                 CC = 4*4+3
             Case &H9F
@@ -313,63 +313,63 @@ Partial Public Class Z80
                 intRTemp -= 1
                 CC = 4
 
-                '[cc] AND IDH
+                ' AND IDH
             Case &HA0, &HA1, &HA2, &HA3
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HA4 '[cc] AND A,IDH
+            Case &HA4 ' AND A,IDH
                 and_a(getIDH)
                 CC = 4*2+1
-            Case &HA5 '[cc] AND A,IDL
+            Case &HA5 ' AND A,IDL
                 and_a(getIDL)
                 CC = 4*2+1
-            Case &HA6 '[cc] AND A,(ID+d)
+            Case &HA6 ' AND A,(ID+d)
                 and_a(peekb(id_d))
                 CC = 4*4+3
 
-                '[cc] XOR IDH
+                ' XOR IDH
             Case &HA7, &HA8, &HA9, &HAA, &HAB
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HAC '[cc] XOR A,IDH
+            Case &HAC ' XOR A,IDH
                 xor_a(getIDH)
                 CC = 4*2+1
-            Case &HAD '[cc] XOR A,IDL
+            Case &HAD ' XOR A,IDL
                 xor_a(getIDL)
                 CC = 4*2+1
-            Case &HAE '[cc] XOR A,(ID+d)
+            Case &HAE ' XOR A,(ID+d)
                 xor_a(peekb(id_d))
                 CC = 4*4+3
 
-                '[cc] OR IDH
+                ' OR IDH
             Case &HAF, &HB0, &HB1, &HB2, &HB3
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HB4 '[cc] OR A,IDH
+            Case &HB4 ' OR A,IDH
                 or_a(getIDH)
                 CC = 4*2+1
-            Case &HB5 '[cc] OR A,IDL
+            Case &HB5 ' OR A,IDL
                 or_a(getIDL)
                 CC = 4*2+1
-            Case &HB6 '[cc] OR A,(ID+d)
+            Case &HB6 ' OR A,(ID+d)
                 or_a(peekb(id_d))
                 CC = 4*4+3
 
-                '[cc] CP IDH
+                ' CP IDH
             Case &HB7, &HB8, &HB9, &HBA, &HBB
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HBC '[cc] CP A,IDH
+            Case &HBC ' CP A,IDH
                 cp_a(getIDH)
                 CC = 4*2+1
-            Case &HBD '[cc] CP A,IDL
+            Case &HBD ' CP A,IDL
                 cp_a(getIDL)
                 CC = 4*2+1
-            Case &HBE '[cc] CP A,(ID+d)
+            Case &HBE ' CP A,(ID+d)
                 cp_a(peekb(id_d))
                 CC = 4*4+3
             Case &HBF
@@ -380,7 +380,7 @@ Partial Public Class Z80
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HCB '[cc] BIT n,(ID+d)
+            Case &HCB ' BIT n,(ID+d)
                 x = id_d()
                 arg8 = nxtpcb()
                 execute_id_cb(arg8, x)
@@ -393,14 +393,14 @@ Partial Public Class Z80
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HE1 '[cc] POP ID
+            Case &HE1 ' POP ID
                 regID = popw()
                 CC = 4*3+2
             Case &HE2
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HE3 '[cc] EX (SP),ID
+            Case &HE3 ' EX (SP),ID
                 x = regID
                 regID = peekw(regSP)
                 pokew(regSP, x)
@@ -409,21 +409,21 @@ Partial Public Class Z80
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HE5 '[cc] PUSH ID
+            Case &HE5 ' PUSH ID
                 pushw(regID)
                 CC = 4*3+3
             Case &HE6, &HE7, &HE8
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HE9 '[cc] JP (ID)
+            Case &HE9 ' JP (ID)
                 regPC = regID
                 CC = 4*2
             Case &HEA, &HEB, &HEC, &HED, &HEE, &HEF, &HF0, &HF1, &HF2, &HF3, &HF4, &HF5, &HF6, &HF7, &HF8, &HFA, &HFB, &HFC, &HFD, &HFE, &HFF
                 regPC = dec16(regPC)
                 intRTemp -= 1
                 CC = 4
-            Case &HF9 '[cc] LD SP,ID
+            Case &HF9 ' LD SP,ID
                 regSP = regID
                 CC = 4*2+2
             Case Else
