@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 Public Class AboutBox
 
     Private Sub AboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
