@@ -32,8 +32,8 @@ Public Class Imprimante
         FichierSelect.Filter = "Impression Hector (*.TXT)|*.TXT"
         FichierSelect.Title = "Choisir un nom de fichier pour enregistrer le listing"
 
-        ' 2 is DialogResult.Cancel. An empty name also abandons the save.
-        If FichierSelect.ShowDialog() = 2 Or Len(FichierSelect.FileName) = 0 Then Exit Sub
+        ' An empty name also abandons the save.
+        If FichierSelect.ShowDialog() = DialogResult.Cancel Or Len(FichierSelect.FileName) = 0 Then Exit Sub
         info = New IO.FileInfo(FichierSelect.FileName)
         If IO.File.Exists(info.FullName) = True Then IO.File.Delete(info.FullName)
 
