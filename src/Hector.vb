@@ -329,12 +329,12 @@ Module Hector
             Select Case time
                 Case Is > 15
                 Case Is > 10
-                    Bit_State = (1 = 1)
+                    Bit_State = True
                     ' Bits fill the byte from bit 0 upward. Phase_K7 stays in 0..7, so 2 ^
                     ' Phase_K7 is 1 to 128 and fits a Byte.
                     Bit_stop = 2 ^ Phase_K7
                 Case Is > 2 'Si on reste plus de deux cycles dans cette phase on positionne 
-                    Bit_State = (1 = 1)
+                    Bit_State = True
                     Bit_stop = 0
             End Select
 
@@ -388,9 +388,6 @@ Module Hector
 
         'Fichier TEST.wav, Frequence 44.1Khz, 1 CANNAUX, 16 Bits par échantillons
         Message1 = "RIFF"
-        Longueur_Fichier_WAVE_Moins_8 = Longueur_Fichier_WAVE_Moins_8
-        Message2 = Message2
-        Message3 = Message3
         Longueur_Header_WAVEfmt = 16
         Type_de_Format = 1
         Nombre_De_Cannaux = 1
@@ -977,9 +974,7 @@ Module Hector
     End Sub
 
     Public Function Son_Sn76477() As Int16
-        Dim Son As Int16
-        Son = SN76477.STREAM_UPDATE()
-        Return Son
+        Return SN76477.STREAM_UPDATE()
     End Function
 
 End Module
