@@ -181,7 +181,7 @@ Module Hector
     Sub IO_Machine(ByRef Adr As Integer, ByRef Value As Byte)
         Static State_Port4000 As Byte = 0
         Static Phi_K7 As Byte = 0
-        Dim ValourSonAjout As Integer
+        Dim Duree_Phase As Integer
 
         Select Case Adr ' On choisit la bonne Adresse id $3800 ou $8000 ou $C000
             ' Adr is always below $4000 here, so these cases compare against $0800-$080C, not
@@ -253,10 +253,10 @@ Module Hector
                     'PRECEDENT = 00000111, mais SUIVANT = 00000000
                     If m_CK_signal < Phi_K7 Then
                         'Il faut faire un tour du cadran : le compteur prend 128 valeurs (0 à 127)
-                        ValourSonAjout = (128 - Phi_K7) + m_CK_signal
+                        Duree_Phase = (128 - Phi_K7) + m_CK_signal
                     Else
                         'Cas Normal
-                        ValourSonAjout = m_CK_signal - Phi_K7
+                        Duree_Phase = m_CK_signal - Phi_K7
                     End If
                     ' Phi_K7 and State_Port4000 are Static, so the last edge is remembered across
                     ' calls and across recordings.
@@ -264,9 +264,9 @@ Module Hector
                     ' Edges are stored only while a recording runs.
                     If Enregistre_en_cours Then
                         If Enregistre_WAV = True Then
-                            Remplir_bit_WAVE((Value And &H80) <> 0, ValourSonAjout)
+                            Remplir_bit_WAVE((Value And &H80) <> 0, Duree_Phase)
                         Else
-                            Remplir_bit_K7((Value And &H80) <> 0, ValourSonAjout)
+                            Remplir_bit_K7((Value And &H80) <> 0, Duree_Phase)
                         End If
                     End If
                 End If
@@ -319,7 +319,7 @@ Module Hector
         Static Phase_K7 As Byte = 0
         Static Octet_Build_K7 As Byte = 0
         Static Ancien_State As Boolean = False
-        Dim Bit_stop As Byte = 0
+        Dim Valeur_Bit As Byte = 0
 
         Bit_State = False 'Par défaut on est sur 0
         ' Only falling edges are decoded, so time is the length of the high phase that just ended.
@@ -332,16 +332,16 @@ Module Hector
                     Bit_State = True
                     ' Bits fill the byte from bit 0 upward. Phase_K7 stays in 0..7, so 2 ^
                     ' Phase_K7 is 1 to 128 and fits a Byte.
-                    Bit_stop = 2 ^ Phase_K7
+                    Valeur_Bit = 2 ^ Phase_K7
                 Case Is > 2 'Si on reste plus de deux cycles dans cette phase on positionne 
                     Bit_State = True
-                    Bit_stop = 0
+                    Valeur_Bit = 0
             End Select
 
             ' Ancien_State is Static and only ever becomes True, so only the first falling edge
             ' since start-up is not stored.
             If Bit_State = True And Ancien_State = True Then
-                Octet_Build_K7 = Octet_Build_K7 Or Bit_stop
+                Octet_Build_K7 = Octet_Build_K7 Or Valeur_Bit
                 Phase_K7 = Phase_K7 + 1
                 ' After eight bits the byte is stored and the next byte starts from zero.
                 If Phase_K7 > 7 Then
@@ -357,20 +357,20 @@ Module Hector
 
     Sub Enregistrement_Wave()
         Dim File As String
-        Dim Message1 As String = "RIFF"
-        Dim Message2 As String = "WAVE"
-        Dim Message3 As String = "fmt "
+        Dim Entete_RIFF As String = "RIFF"
+        Dim Type_WAVE As String = "WAVE"
+        Dim Bloc_fmt As String = "fmt "
         Dim Longueur_Header_WAVEfmt As Int32 = 16
         Dim Type_de_Format As Int16 = 1 'Audio
         Dim Longueur_Data_Chunk As Int32
         Dim Longueur_Fichier_WAVE_Moins_8 As Int32
-        Dim Cmd As String
+        Dim Bloc_data As String
         Dim Frequency As Int32
         Dim Nombre_De_Cannaux As Int16
         Dim Rythme_DATA As Int32
         Dim Quantum_DATA As Int16
         Dim Resolution_Echantillonnage As Int16
-        Dim Buffer_Int16 As Int16
+        Dim Bits_Par_Echantillon As Int16
 
         Dim e As Integer
 
@@ -383,20 +383,20 @@ Module Hector
         ' written.
         If SaveFileDialogBrowseK7.FileName = "" Then Exit Sub
 
-        Buffer_Int16 = 16
+        Bits_Par_Echantillon = 16
         File = SaveFileDialogBrowseK7.FileName
 
         'Fichier TEST.wav, Frequence 44.1Khz, 1 CANNAUX, 16 Bits par échantillons
-        Message1 = "RIFF"
+        Entete_RIFF = "RIFF"
         Longueur_Header_WAVEfmt = 16
         Type_de_Format = 1
         Nombre_De_Cannaux = 1
         Frequency = 44100
         ' Example: 1 x 44100 x 2 = 88200 bytes per second, with a block of 2 bytes.
-        Rythme_DATA = Nombre_De_Cannaux * Frequency * (Buffer_Int16 / 8)
-        Quantum_DATA = Nombre_De_Cannaux * (Buffer_Int16 / 8)
-        Resolution_Echantillonnage = Buffer_Int16
-        Cmd = "data"
+        Rythme_DATA = Nombre_De_Cannaux * Frequency * (Bits_Par_Echantillon / 8)
+        Quantum_DATA = Nombre_De_Cannaux * (Bits_Par_Echantillon / 8)
+        Resolution_Echantillonnage = Bits_Par_Echantillon
+        Bloc_data = "data"
         ' Mono 16-bit means two bytes per sample. Example: Position_Enregistre 1000 gives a data
         ' length of 2010 and a RIFF size of 2010 + 36 = 2046.
         Longueur_Data_Chunk = Nombre_De_Cannaux * (Position_Enregistre + 5) * 2
@@ -411,10 +411,10 @@ Module Hector
 
         ' In Binary mode FilePut writes strings and arrays with no length prefix, so the tags and
         ' fields make up the 44-byte header used in the size above.
-        FilePut(e, Message1)
+        FilePut(e, Entete_RIFF)
         FilePut(e, Longueur_Fichier_WAVE_Moins_8)
-        FilePut(e, Message2)
-        FilePut(e, Message3)
+        FilePut(e, Type_WAVE)
+        FilePut(e, Bloc_fmt)
         FilePut(e, Longueur_Header_WAVEfmt)
         FilePut(e, Type_de_Format)
         FilePut(e, Nombre_De_Cannaux)
@@ -422,7 +422,7 @@ Module Hector
         FilePut(e, Rythme_DATA)
         FilePut(e, Quantum_DATA)
         FilePut(e, Resolution_Echantillonnage)
-        FilePut(e, Cmd)
+        FilePut(e, Bloc_data)
         FilePut(e, Longueur_Data_Chunk)
         ' Shrinks the buffer so only the recorded part plus the five trailing entries counted in
         ' Longueur_Data_Chunk is written.
