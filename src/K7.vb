@@ -6,7 +6,7 @@ Public Class K7
 
     Public MotorON As Boolean
     Private bK7(10) As Byte
-    Private LenghtK7 As Integer
+    Private LengthK7 As Integer
     Public Nb_Bloc As Integer = 0
     Public Liste_Bloc As String = ""
     Private Attente As Integer = 0
@@ -31,8 +31,8 @@ Public Class K7
             MsgBox("Erreur: fichier K7 introuvable" & Name_File & ".", MsgBoxStyle.Critical, "Hector")
             Exit Sub
         End If
-        LenghtK7 = FileLen(Name_File)
-        ReDim bK7(LenghtK7)
+        LengthK7 = FileLen(Name_File)
+        ReDim bK7(LengthK7)
         bK7 = My.Computer.FileSystem.ReadAllBytes(Name_File)
         Pointeur_Bit = 0
         Pointeur_Octet = 0
@@ -59,8 +59,8 @@ Public Class K7
 
     Public Function Lecture_Port() As Integer
         ' Static locals keep the current byte and the frame count between port reads.
-        Static temp As Integer
-        Static bit_finish As Boolean = False
+        Static Octet_Courant As Integer
+        Static Bloc_En_Cours As Boolean = False
         Static impulse As Integer = 0
 
         'Calibrage et Synchro
@@ -73,7 +73,7 @@ Public Class K7
         'On récupère octet par octet les bits
         If EtatK7 > 600 Then
             'En format original
-            If bit_finish = False And Forth = False Then
+            If Bloc_En_Cours = False And Forth = False Then
                 'Fin du fichier
                 If Me.Pointeur_Octet + 5 >= bK7.Length Then
                     MsgBox("La cassette a été entirement lue ! " & vbCrLf & " Veuillez rembobiner.", MsgBoxStyle.OkOnly, "K7 au bout ! ")
@@ -108,11 +108,11 @@ Public Class K7
                 End If
                 ' The length byte counts itself: a 5 sends 6 bytes, a 0 sends 257.
                 Taille_Bloc_Init = impulse
-                bit_finish = True
+                Bloc_En_Cours = True
             End If
 
             'En format hector forth
-            If bit_finish = False And Forth = True Then
+            If Bloc_En_Cours = False And Forth = True Then
                 'Image Screen Forth
                 impulse = 822
                 ' Screens are a fixed 822 bytes, counted from the first non-zero byte.
@@ -128,14 +128,14 @@ Public Class K7
                         Return -1
                     End If
                 End While
-                bit_finish = True
+                Bloc_En_Cours = True
             End If
 
-            If Me.Pointeur_Bit = 0 Then temp = bK7(Me.Pointeur_Octet)
+            If Me.Pointeur_Bit = 0 Then Octet_Courant = bK7(Me.Pointeur_Octet)
 
             ' One bit per call, low bit first. A 1 adds 19 and a 0 adds 9.
-            If (temp And &H1) Then CK_signal += 19 Else CK_signal += 9
-            temp = temp >> 1
+            If (Octet_Courant And &H1) Then CK_signal += 19 Else CK_signal += 9
+            Octet_Courant = Octet_Courant >> 1
             Me.Pointeur_Bit += 1
 
             'Fin de l'octet
@@ -146,7 +146,7 @@ Public Class K7
 
                 'Fin du bloc
                 If impulse <= 0 Then
-                    bit_finish = False
+                    Bloc_En_Cours = False
                     Me.Nb_Bloc += 1
                     ' From 596 there are four more sync calls before the next frame. FE gets 80,
                     ' and a Forth screen, from 10, gets 590.
@@ -157,15 +157,15 @@ Public Class K7
             End If
 
             'Rebobine
-            If Me.Pointeur_Octet >= Me.LenghtK7 Then
+            If Me.Pointeur_Octet >= Me.LengthK7 Then
                 Me.EtatK7 = 0
                 ' A block that ended here is already counted; one cut short by the file end is not.
-                Me.Liste_Bloc &= vbCrLf & vbCrLf & "Nombre de bloc de donnés lus :" & IIf(bit_finish, Nb_Bloc + 1, Nb_Bloc)
+                Me.Liste_Bloc &= vbCrLf & vbCrLf & "Nombre de bloc de donnés lus :" & IIf(Bloc_En_Cours, Nb_Bloc + 1, Nb_Bloc)
             End If
         End If
         ' Sync ends here. The bit position and frame flag are reset so a rewind starts on a fresh
         ' frame.
-        If EtatK7 = 600 Then EtatK7 += 1 : Pointeur_Bit = 0 : bit_finish = False
+        If EtatK7 = 600 Then EtatK7 += 1 : Pointeur_Bit = 0 : Bloc_En_Cours = False
         'Inversion du Flip-Flop et du bit 7 (Port tctrl)
         If Flip_Flop = 0 Then Flip_Flop = &H80 Else Flip_Flop = &H0
         ' Bit 7 belongs to the flip-flop, which flips on every read, so the counter keeps 7 bits.
