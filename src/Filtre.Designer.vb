@@ -49,7 +49,7 @@ Partial Class Filtre
         Me.Button15_18 = New System.Windows.Forms.Button()
         Me.Button6_7 = New System.Windows.Forms.Button()
         Me.Button22_25 = New System.Windows.Forms.Button()
-        Me.ButtonAppy = New System.Windows.Forms.Button()
+        Me.ButtonApply = New System.Windows.Forms.Button()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.Label11 = New System.Windows.Forms.Label()
@@ -323,14 +323,14 @@ Partial Class Filtre
         Me.Button22_25.Text = "22Khz - 25KHz"
         Me.Button22_25.UseVisualStyleBackColor = True
         '
-        'ButtonAppy
+        'ButtonApply
         '
-        Me.ButtonAppy.Location = New System.Drawing.Point(255, 300)
-        Me.ButtonAppy.Name = "ButtonAppy"
-        Me.ButtonAppy.Size = New System.Drawing.Size(75, 23)
-        Me.ButtonAppy.TabIndex = 6
-        Me.ButtonAppy.Text = "Appliquer"
-        Me.ButtonAppy.UseVisualStyleBackColor = True
+        Me.ButtonApply.Location = New System.Drawing.Point(255, 300)
+        Me.ButtonApply.Name = "ButtonApply"
+        Me.ButtonApply.Size = New System.Drawing.Size(75, 23)
+        Me.ButtonApply.TabIndex = 6
+        Me.ButtonApply.Text = "Appliquer"
+        Me.ButtonApply.UseVisualStyleBackColor = True
         '
         'PictureBox1
         '
@@ -391,7 +391,7 @@ Partial Class Filtre
         Me.Controls.Add(Me.Label11)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.PictureBox1)
-        Me.Controls.Add(Me.ButtonAppy)
+        Me.Controls.Add(Me.ButtonApply)
         Me.Controls.Add(Me.ButtonCancel)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.ButtonOK)
@@ -445,7 +445,7 @@ Partial Class Filtre
     Friend WithEvents Button15_18 As System.Windows.Forms.Button
     Friend WithEvents Button6_7 As System.Windows.Forms.Button
     Friend WithEvents Button22_25 As System.Windows.Forms.Button
-    Friend WithEvents ButtonAppy As System.Windows.Forms.Button
+    Friend WithEvents ButtonApply As System.Windows.Forms.Button
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents Label11 As System.Windows.Forms.Label

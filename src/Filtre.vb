@@ -115,7 +115,7 @@ Public Class Filtre
     ''' <summary>
     ''' Writes the coefficients while the dialog stays open, so they can be heard live.
     ''' </summary>
-    Private Sub ButtonAppy_Click(sender As System.Object, e As System.EventArgs) Handles ButtonAppy.Click
+    Private Sub ButtonApply_Click(sender As System.Object, e As System.EventArgs) Handles ButtonApply.Click
         Load_Param()
     End Sub
 End Class

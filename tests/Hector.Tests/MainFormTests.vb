@@ -34,10 +34,10 @@ Public Class MainFormTests
         Dim Boite As New Filtre
         Boite.Show()
         Boite.Button15_18.PerformClick()
-        Boite.ButtonAppy.PerformClick()
+        Boite.ButtonApply.PerformClick()
         Dim Large As Integer = Crete(f)
         Boite.Button6_7.PerformClick()
-        Boite.ButtonAppy.PerformClick()
+        Boite.ButtonApply.PerformClick()
         Dim Etroit As Integer = Crete(f)
         Boite.Close()
         Assert.InRange(Large, 800, 1200)
