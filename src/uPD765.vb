@@ -21,10 +21,10 @@ Public Module uPD765
     Public DiskA_type, DiskB_type as Type_Disk
 
     ''' <summary>
-    ''' Pointeur_ecriture is the index of the next result byte the CPU will read. Nb_cmd counts the
+    ''' Pointeur_lecture is the index of the next result byte the CPU will read. Nb_cmd counts the
     ''' command bytes already stored.
     ''' </summary>
-    Private Nb_cmd,Nb_Resu, Pointeur_ecriture as Byte
+    Private Nb_cmd,Nb_Resu, Pointeur_lecture as Byte
     Private ST0, ST1, ST2, ST3,  NCN, EQT, GPL, STP,  HLT, ND, HUT, SRT,  DTL, SC, D,  US, C, H, R, N as Byte
 
     Private Main as Byte
@@ -130,10 +130,10 @@ Public Module uPD765
         ' Outside the result phase a read returns 0 and the pointer does not move.
         If Status_uPD <> State_uPD.Resultat Then Return 0
 
-        Lecture_Registre = Result(Pointeur_ecriture)
-        Pointeur_ecriture += 1
+        Lecture_Registre = Result(Pointeur_lecture)
+        Pointeur_lecture += 1
         ' After the last result byte, the controller is ready for a new command.
-        If Pointeur_ecriture >= Nb_Resu Then
+        If Pointeur_lecture >= Nb_Resu Then
             Status_uPD = State_uPD.Commande
             Main = &H80
         End If
@@ -194,7 +194,7 @@ Public Module uPD765
             Main = &HC0
             Result(0) = ST0
             Nb_Resu = 1
-            Pointeur_ecriture = 0
+            Pointeur_lecture = 0
             Nb_cmd = 0
         End If
 
@@ -252,7 +252,7 @@ Public Module uPD765
         Result(0) = ST0
         Result(1) = PCN(US)
         Nb_Resu = 2
-        Pointeur_ecriture = 0
+        Pointeur_lecture = 0
         Status_uPD = State_uPD.Resultat
         ST0 = ST0 And &HFD
         ST3 = &H28
@@ -267,7 +267,7 @@ Public Module uPD765
         Main = &HC0
         Result(0) = ST3
         Nb_Resu = 1
-        Pointeur_ecriture = 0
+        Pointeur_lecture = 0
         Status_uPD = State_uPD.Resultat
         Nb_cmd = 0
         ST0 = 0
@@ -304,7 +304,7 @@ Public Module uPD765
             Result(6) = N
             Octet_Courant = 0
             Nb_Resu = 7
-            Pointeur_ecriture = 0
+            Pointeur_lecture = 0
             Status_uPD = State_uPD.Execute
             Nb_cmd = 0
             Lance_NMI_uPD(160)
@@ -324,7 +324,7 @@ Public Module uPD765
             Result(5) = R
             Result(6) = N
             Nb_Resu = 7
-            Pointeur_ecriture = 0
+            Pointeur_lecture = 0
             Status_uPD = State_uPD.Resultat
             Nb_cmd = 0
             Lance_interrup_uPD()
@@ -360,7 +360,7 @@ Public Module uPD765
         Result(6) = N
         Octet_Courant = 0
         Nb_Resu = 7
-        Pointeur_ecriture = 0
+        Pointeur_lecture = 0
         Status_uPD = State_uPD.Execute
         Nb_cmd = 0
         Lance_NMI_uPD(160)
@@ -379,7 +379,7 @@ Public Module uPD765
 
         Main = &H80
         Nb_Resu = 0
-        Pointeur_ecriture = 0
+        Pointeur_lecture = 0
         ST0 = &H2
         ST1 = 0
         ST2 = 0
@@ -431,7 +431,7 @@ Public Module uPD765
         Result(6) = N
         Octet_Courant = 0
         Nb_Resu = 7
-        Pointeur_ecriture = 0
+        Pointeur_lecture = 0
         Status_uPD = State_uPD.Execute
         Nb_cmd = 0
         Lance_NMI_uPD(160)
