@@ -367,10 +367,10 @@ Public Module WD1793
     End Sub
 
     ''' <summary>
-    ''' dp counts the sectors written by Write track. dq is the byte position within the current
-    ''' data field.
+    ''' Nb_Secteurs counts the sectors written by Write track. Octet_Champ is the byte position
+    ''' within the current data field.
     ''' </summary>
-    Dim dp, dq As Integer
+    Dim Nb_Secteurs, Octet_Champ As Integer
 
     Public Sub wd17xx_data_w(ByVal Value As Byte)
 
@@ -392,19 +392,19 @@ Public Module WD1793
             'Ecriture piste
             If Track_Status = 2 Then
                 ' Only the first 512 bytes of each 567-byte field reach the image.
-                If dq < 512 Then
-                    fd(Adresse(Actual_Face, R_Track, R_Sector, dq)) = Value
-                    If uPD765.Demande_Trace_FD And dq = 0 Then Strg_FdC1793 = Strg_FdC1793 & "@ " & dq & " => dans disquette! F=" & Actual_Face & " T=" & R_Track & " S=" & R_Sector & " v=" & Value & vbCrLf
+                If Octet_Champ < 512 Then
+                    fd(Adresse(Actual_Face, R_Track, R_Sector, Octet_Champ)) = Value
+                    If uPD765.Demande_Trace_FD And Octet_Champ = 0 Then Strg_FdC1793 = Strg_FdC1793 & "@ " & Octet_Champ & " => dans disquette! F=" & Actual_Face & " T=" & R_Track & " S=" & R_Sector & " v=" & Value & vbCrLf
                 End If
-                dq += 1
-                If dq >= 567 Then
-                    dp += 1
+                Octet_Champ += 1
+                If Octet_Champ >= 567 Then
+                    Nb_Secteurs += 1
                     ' The header block below also sees this byte, and the increment at the end
                     ' brings Octet to 0 for the next byte.
                     Octet = -1
-                    ' dp starts at 1, so state 4 is reached after nine sectors, matching the
+                    ' Nb_Secteurs starts at 1, so state 4 is reached after nine sectors, matching the
                     ' 4608-byte side.
-                    If dp > 9 Then
+                    If Nb_Secteurs > 9 Then
                         Track_Status = 4
                     Else
                         Track_Status = 1
@@ -419,7 +419,7 @@ Public Module WD1793
                 End If
                 If Octet >= 58 Then
                     Track_Status = 2
-                    dq = 0
+                    Octet_Champ = 0
                     Octet = 0
                 End If
             End If
@@ -429,7 +429,7 @@ Public Module WD1793
                 If Octet >= 146 Then
                     Track_Status = 1
                     Octet = 0
-                    dp = 1
+                    Nb_Secteurs = 1
                 End If
             End If
             Octet += 1
