@@ -266,7 +266,7 @@ Public Module WD1793
             Put_Bit(Status, TRACK_00, R_Track = 0)
             Put_Bit(Status, DRQ, True)
         Else
-            Actual_Commande = 0
+            Actual_Commande = _ERROR
             Status = 0
             Put_Bit(Status, SEEK_ERROR, True)
             Put_Bit(Status, DRQ, True)
@@ -290,7 +290,7 @@ Public Module WD1793
                 Put_Bit(Status, DRQ, True)
 
             Else
-                Actual_Commande = 0
+                Actual_Commande = _ERROR
                 Status = 0
                 Put_Bit(Status, SEEK_ERROR, True)
                 Put_Bit(Status, DRQ, True)
@@ -303,7 +303,7 @@ Public Module WD1793
                 Put_Bit(Status, TRACK_00, R_Track = 0)
                 Put_Bit(Status, DRQ, True)
             Else
-                Actual_Commande = 0
+                Actual_Commande = _ERROR
                 Status = 0
                 Put_Bit(Status, SEEK_ERROR, True)
                 Put_Bit(Status, DRQ, True)
@@ -326,7 +326,7 @@ Public Module WD1793
                 R_Track += 1
                 Erreur = False
             Else
-                Actual_Commande = 0
+                Actual_Commande = _ERROR
                 Erreur = True
             End If
 
@@ -336,7 +336,7 @@ Public Module WD1793
                 R_Track -= 1
                 Erreur = False
             Else
-                Actual_Commande = 0
+                Actual_Commande = _ERROR
                 Erreur = True
             End If
         End If
