@@ -21,7 +21,7 @@ Public Module WD1793
     ''' These are also bit positions, and they share numbers with the group above. For example, DRQ
     ''' and INDEX are both bit 1.
     ''' </summary>
-    Private WRITE_PPROTECT As Byte = 6
+    Private WRITE_PROTECT As Byte = 6
     Private RECORD_TYPE As Byte = 5
     Private WRITE_FAULT As Byte = 5
     Private RECORD_NOT_FOUND As Byte = 4
