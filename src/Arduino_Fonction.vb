@@ -5,7 +5,7 @@ Partial Public Module Arduino
     ''' of &amp;H2.
     ''' </summary>
     Private Function LOAD() As Boolean
-        Static Amplitude As Int32
+        Static Adresse As Int32
         Static Fichier() As Byte
         Static Fichier_Adr_H As Byte
         Static Fichier_Adr_L As Byte
@@ -17,9 +17,9 @@ Partial Public Module Arduino
             Case 0
                 Pas_Fonction += 1
                 Pointeur = 0
-                Amplitude = MainForm.Conv_Strg_To_Int(Param_Fonction(2))
-                Fichier_Adr_H = (Amplitude >> 8)
-                Fichier_Adr_L = Amplitude And 255
+                Adresse = MainForm.Conv_Strg_To_Int(Param_Fonction(2))
+                Fichier_Adr_H = (Adresse >> 8)
+                Fichier_Adr_L = Adresse And 255
             Case 1 'Commande LOAD
                 Dim phrase As String = "File name : " & Param_Fonction(1)
                 If Ecrit_Ligne(phrase) Then
@@ -28,7 +28,7 @@ Partial Public Module Arduino
                         Fichier = FileIO.FileSystem.ReadAllBytes(Chemin_Fichier(Param_Fonction(1)))
                         ' The file must fit between the load address and 65535. At &H4200 (16896)
                         ' that allows 48640 bytes.
-                        If Fichier.Length > (65536 - Amplitude) Then
+                        If Fichier.Length > (65536 - Adresse) Then
                             Pas_Fonction = 99
                             ' Skips setting the length bytes. Step 99 reports the error, and
                             ' nothing is sent to the machine.
@@ -42,7 +42,7 @@ Partial Public Module Arduino
                     End Try
                 End If
             Case 2 ' Envoi Adresse
-                Dim phrase As String = "Adress to load (video): " & Hex(Amplitude)
+                Dim phrase As String = "Adress to load (video): " & Hex(Adresse)
                 If Ecrit_Ligne(phrase) Then
                     Pas_Fonction += 1
                 End If
@@ -62,7 +62,7 @@ Partial Public Module Arduino
                 If Envoi_Octet(Fichier_Adr_H) Then Pas_Fonction += 1
             Case 7 ' ENvoi Adr_L
                 If Envoi_Octet(Fichier_Adr_L) Then Pas_Fonction += 1
-                Amplitude = 0
+                Adresse = 0
             Case 8 'Envoi memoire
                 ' An empty file ends with its header: the machine expects no byte.
                 If Pointeur >= Fichier.Length Then Pas_Fonction += 1 : Exit Select
@@ -93,11 +93,11 @@ Partial Public Module Arduino
 
     ''' <summary>
     ''' Sends order &amp;H3 (or &amp;H83 with PVideo), then the length and address. It then reads
-    ''' Amplitude_T bytes back and writes them to the file.
+    ''' Longueur bytes back and writes them to the file.
     ''' </summary>
     Private Function SAVE() As Boolean
-        Static Amplitude As Int32
-        Static Amplitude_T As Int32
+        Static Adresse As Int32
+        Static Longueur As Int32
         Static Fichier() As Byte
         Static Fichier_Adr_H As Byte
         Static Fichier_Adr_L As Byte
@@ -109,17 +109,17 @@ Partial Public Module Arduino
             Case 0
                 Pas_Fonction += 1
                 Pointeur = 0
-                Amplitude = MainForm.Conv_Strg_To_Int(Param_Fonction(2))
-                Fichier_Adr_H = (Amplitude >> 8)
+                Adresse = MainForm.Conv_Strg_To_Int(Param_Fonction(2))
+                Fichier_Adr_H = (Adresse >> 8)
 
-                Fichier_Adr_L = Amplitude And 255
-                Amplitude_T = MainForm.Conv_Strg_To_Int(Param_Fonction(3))
-                Fichier_lgr_H = (Amplitude_T >> 8)
-                Fichier_lgr_L = Amplitude_T And 255
+                Fichier_Adr_L = Adresse And 255
+                Longueur = MainForm.Conv_Strg_To_Int(Param_Fonction(3))
+                Fichier_lgr_H = (Longueur >> 8)
+                Fichier_lgr_L = Longueur And 255
                 ' The area must end at 65535 at most, so &HF000 + &H2000 fails and &HFFF0 + &H10
                 ' passes. Step 99 follows directly from here, so nothing is sent.
-                If Amplitude_T + Amplitude > 2 ^ 16 Then Pas_Fonction = 99
-                Fichier = New Byte(Amplitude_T - 1) {}
+                If Longueur + Adresse > 2 ^ 16 Then Pas_Fonction = 99
+                Fichier = New Byte(Longueur - 1) {}
             Case 1 'Commande SAVE
                 If PVideo Then
                     Ordre = &H83
@@ -139,15 +139,15 @@ Partial Public Module Arduino
                 If Envoi_Octet(Fichier_Adr_H) Then Pas_Fonction += 1
             Case 5 ' ENvoi Adr_L
                 If Envoi_Octet(Fichier_Adr_L) Then Pas_Fonction += 1
-                Amplitude = 0
+                Adresse = 0
             Case 6 'Reception memoire
 
                 ' A zero length ends here: the machine sends no byte.
-                If Pointeur >= Amplitude_T Then Pas_Fonction += 1 : Exit Select
+                If Pointeur >= Longueur Then Pas_Fonction += 1 : Exit Select
                 ' Passing an array element ByRef lets the byte land directly in the array.
                 If Lit_Octet(Fichier(Pointeur)) Then
                     Pointeur += 1
-                    If Pointeur >= Amplitude_T Then Pas_Fonction += 1
+                    If Pointeur >= Longueur Then Pas_Fonction += 1
                 End If
 
             Case 7
@@ -518,15 +518,15 @@ Partial Public Module Arduino
     ''' &amp;H42 then &amp;H00.
     ''' </summary>
     Private Function GO() As Boolean
-        Dim Amplitude As Int32
+        Dim Adresse As Int32
         Static Fichier_Adr_H As Byte
         Static Fichier_Adr_L As Byte
         GO = False
         Select Case Pas_Fonction
             Case 0
-                Amplitude = MainForm.Conv_Strg_To_Int(Param_Fonction(1))
-                Fichier_Adr_H = (Amplitude >> 8)
-                Fichier_Adr_L = Amplitude And 255
+                Adresse = MainForm.Conv_Strg_To_Int(Param_Fonction(1))
+                Fichier_Adr_H = (Adresse >> 8)
+                Fichier_Adr_L = Adresse And 255
                 Pas_Fonction += 1
             Case 1 'Commande GO
                 If Envoi_Octet(&H0) Then Pas_Fonction += 1
@@ -546,7 +546,7 @@ Partial Public Module Arduino
     ''' After the status line, sends six constant bytes, one per step.
     ''' </summary>
     Private Function CODE() As Boolean
-        Dim Amplitude As Int32
+        Dim Adresse As Int32
         Static PasS As Integer = 0
         Static Fichier_Adr_H As Byte
         Static Fichier_Adr_L As Byte
@@ -557,9 +557,9 @@ Partial Public Module Arduino
                 Dim phrase As String = "Execution de la commande CODE"
                 If Ecrit_Ligne(phrase) Then Pas_Fonction += 1
             Case 1  'Preparation donn
-                Amplitude = MainForm.Conv_Strg_To_Int(Param_Fonction(1))
-                Fichier_Adr_H = (Amplitude >> 8)
-                Fichier_Adr_L = Amplitude And 255
+                Adresse = MainForm.Conv_Strg_To_Int(Param_Fonction(1))
+                Fichier_Adr_H = (Adresse >> 8)
+                Fichier_Adr_L = Adresse And 255
                 Fichier_lgr_L = MainForm.Conv_Strg_To_Int(Param_Fonction(2))
                 Pas_Fonction += 1
             Case 2 ' Commande de code : 
