@@ -641,8 +641,7 @@ Partial Public Module Arduino
         End Select
     End Function
     Private Function Peek() As Boolean
-        ' Hides the module's keyboard buffer Commande inside this function.
-        Dim Commande As Byte
+        Dim Ordre As Byte
         ' This is Static because step 6 prints the address several calls after it was parsed.
         Static Adresse As Integer
         Static Peek_H As Byte
@@ -665,13 +664,13 @@ Partial Public Module Arduino
                 Pas_Fonction += 1
             Case 2 ' Commande de peek : 
                 If PVideo Then
-                    Commande = &H8A
+                    Ordre = &H8A
                 Else
-                    Commande = &HA
+                    Ordre = &HA
                 End If
                 ' Sends &HA (or &H8A with PVideo), then address high and low. The reply byte is
                 ' read in step 5.
-                If Envoi_Octet(Commande) Then Pas_Fonction += 1
+                If Envoi_Octet(Ordre) Then Pas_Fonction += 1
             Case 3 ' Envoi Adresse H
                 If Envoi_Octet(Peek_H) Then Pas_Fonction += 1
             Case 4 ' Envoi 
