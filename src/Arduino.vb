@@ -63,7 +63,7 @@ Public Module Arduino
     ''' trims it, and Dans_SD keeps it under SD/.
     ''' </summary>
     Public Directory As String = "SD/"
-    Public Flag As Byte = 0
+    Public Rang_Groupe As Byte = 0
 
     '----------------------------------------------------
     '-               Scenario Carte                     -

@@ -248,7 +248,7 @@ Partial Public Module Arduino
             Case 10
                 If Envoi_Octet(13) Then
                     Pas_Fonction += 1
-                    Flag = 0
+                    Rang_Groupe = 0
                 End If
             Case 11
                 Pas_Fonction += 1
@@ -258,14 +258,14 @@ Partial Public Module Arduino
                 ' From the second byte on, bytes go into Disc2_data_write without raising
                 ' Disc2_data_w_ready. The machine paces the stream by posting 4, 3, 2 and then 1
                 ' in Disc2_data_read, one byte per count.
-                Select Case Flag
+                Select Case Rang_Groupe
                     Case 0 ' On attend la sequence FE.xx.xx.xx - ON envoi quand meme le playerL_H
                         ' A group of four starts only if the film holds all of it.
                         If Pointeur + 4 > Player.Length Then Pas_Fonction += 1 : Exit Select
                         If Pointeur = 0 Then
                             If Envoi_Octet(Player(Pointeur)) Then
                                 Pointeur += 1
-                                Flag = 1
+                                Rang_Groupe = 1
                             End If
                         Else
 
@@ -275,14 +275,14 @@ Partial Public Module Arduino
                             If Disc2_data_w_ready = False And Disc2_data_read = &H4 Then
                                 Disc2_data_write = Player(Pointeur)
                                 Pointeur += 1
-                                Flag = 1
+                                Rang_Groupe = 1
                             End If
                         End If
                     Case 1
                         If Disc2_data_w_ready = False And Disc2_data_read = 3 Then
                             Disc2_data_write = Player(Pointeur)
                             Pointeur += 1
-                            Flag += 1
+                            Rang_Groupe += 1
                         End If
 
 
@@ -290,7 +290,7 @@ Partial Public Module Arduino
                         If Disc2_data_read = 2 Then
                             Disc2_data_write = Player(Pointeur)
                             Pointeur += 1
-                            Flag += 1
+                            Rang_Groupe += 1
                         End If
 
 
@@ -302,7 +302,7 @@ Partial Public Module Arduino
                             ' The end is tested on the fourth byte of a group and before the
                             ' next one, so the stream runs in whole groups of four.
                             If Pointeur >= Player.Length Then Pas_Fonction += 1
-                            Flag = 0
+                            Rang_Groupe = 0
                         End If
 
                 End Select
