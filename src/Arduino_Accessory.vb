@@ -59,8 +59,7 @@ Partial Public Module Arduino
                 Pas += 1
             Case 1
                 ' Asc maps the character through the system ANSI code page so it fits in one byte.
-                Dim carac As Char = ChrW(Asc(Mid(Phrase, Phrase.Length - Lgr + 1, 1)))
-                If Ecrit_Caractere(AscW(carac)) Then Pas += 1
+                If Ecrit_Caractere(Asc(Mid(Phrase, Phrase.Length - Lgr + 1, 1))) Then Pas += 1
             Case 2
                 Lgr -= 1
                 If Lgr > 0 Then
@@ -107,7 +106,6 @@ Partial Public Module Arduino
     '
     Private Function Ecrit_Ligne(ByRef Phrase As String) As Boolean
         Ecrit_Ligne = False
-        Dim carac As Char
         Select Case PAS_SP_N1
             Case 0
                 ' Uses the public Index as its countdown, so every line written overwrites Index.
@@ -116,8 +114,7 @@ Partial Public Module Arduino
                 PAS_SP_N1 += 1
                 If Index = 0 Then PAS_SP_N1 = 3
             Case 1
-                carac = ChrW(Asc(Mid(Phrase, Phrase.Length - Index + 1, 1)))
-                If Ecrit_Caractere(AscW(carac)) Then PAS_SP_N1 += 1
+                If Ecrit_Caractere(Asc(Mid(Phrase, Phrase.Length - Index + 1, 1))) Then PAS_SP_N1 += 1
             Case 2
                 Index -= 1
                 If Index > 0 Then
