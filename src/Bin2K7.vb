@@ -124,9 +124,9 @@ Public Class Bin2K7
 
     Private Sub ButtonAjout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAjout.Click
         ' Création des différents blocs
-        Dim ll As UInt16 = 0
-        Dim nbjeux, lationrst As UInt16
-        nbjeux = 0 : lationrst = 0
+        Dim Long_Bloc As UInt16 = 0
+        Dim nbjeux, Reste As UInt16
+        nbjeux = 0 : Reste = 0
 
         ' Vérifie que le type de bloc est renseigné 
         If IsNothing(Type_Bloc) Then
@@ -159,18 +159,18 @@ Public Class Bin2K7
                 'Calcul de la longueur en octets du bloc
                 nbjeux = F_Long >> 8
                 ' This is the remainder of F_Long mod 256.
-                lationrst = F_Long - (nbjeux * 256)
-                If lationrst <> 0 Then
+                Reste = F_Long - (nbjeux * 256)
+                If Reste <> 0 Then
                     ' Each 256-byte slice of data gets a one-byte count in front, so a full slice
                     ' takes 257 bytes. The 6 covers 05, the two words and FF. For example, 600
                     ' bytes gives 2 full slices plus 88: 6 + 514 + 89 = 609. The largest accepted
                     ' file, 49151 bytes, gives 49349, which still fits in UInt16.
-                    ll = 6 + nbjeux * 257 + lationrst + 1
+                    Long_Bloc = 6 + nbjeux * 257 + Reste + 1
                 Else
-                    ll = 6 + nbjeux * 257
+                    Long_Bloc = 6 + nbjeux * 257
                 End If
 
-                Taille += ll
+                Taille += Long_Bloc
                 ' The VB upper bound makes the array Taille + 1 bytes long. PointeurK7 carries on
                 ' from the previous block, so blocks are stored one after another in the order
                 ' they are added.
@@ -193,8 +193,6 @@ Public Class Bin2K7
                     End If
                     PushOctet(Buff(i))
                 Next
-
-                K7(0) = K7(0)
 
             Case "FD"
                 Historik.AppendText("Bloc FD, @pile=" + MainForm.Caractere_hex4(Adr_Pile) + " @lancement=" + MainForm.Caractere_hex4(Adr_Lanc))
