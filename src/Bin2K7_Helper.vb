@@ -52,21 +52,21 @@ Public Class Bin2K7_Helper
 
     ' Définition couleur 0 ET 2
     Private Sub Button_C0C2_Click(sender As System.Object, e As System.EventArgs) Handles Button_C0C2.Click
-        Dim tmp As Byte
+        Dim Couleurs As Byte
         ' Colour 0 goes in bits 0-2 and colour 2 in bits 3-5, e.g. Rouge (1) and Bleu (4) give 1 +
         ' 4*8 = 33. With no list item selected, SelectedIndex is -1, and -1 And 7 gives 7.
-        tmp = ((ComboBoxC0.SelectedIndex And 7) + ((ComboBoxC2.SelectedIndex And 7) << 3))
-        Call Set_Leave("1000", Hex(tmp), "1")
+        Couleurs = ((ComboBoxC0.SelectedIndex And 7) + ((ComboBoxC2.SelectedIndex And 7) << 3))
+        Call Set_Leave("1000", Hex(Couleurs), "1")
 
     End Sub
 
     ' Définition couleur 1 ET 3
     Private Sub ButtonC1C3_Click(sender As System.Object, e As System.EventArgs) Handles ButtonC1C3.Click
-        Dim tmp As Byte
-        tmp = ((ComboBoxC1.SelectedIndex And 7) + ((ComboBoxC3.SelectedIndex And 7) << 3))
+        Dim Couleurs As Byte
+        Couleurs = ((ComboBoxC1.SelectedIndex And 7) + ((ComboBoxC3.SelectedIndex And 7) << 3))
         ' Bit 6 (64) flags half tone; the largest value, 7 + 56 + 64 = 127, still fits a Byte.
-        If (CheckBoxHT.Checked) Then tmp += 64
-        Call Set_Leave("1800", Hex(tmp), "1")
+        If (CheckBoxHT.Checked) Then Couleurs += 64
+        Call Set_Leave("1800", Hex(Couleurs), "1")
     End Sub
 
     ' Génération BANDE décorative HAUTE
