@@ -13,19 +13,19 @@ Public Class Transfert
     ''' WAV header fields, written in this order. Integer fields take 4 bytes and Short fields 2, so
     ''' changing a type shifts every later field.
     ''' </summary>
-    Dim F1 As String = "RIFF"
-    Private F2 As Integer
-    Dim F3 As String = "WAVE"
-    Dim F4 As String = "fmt "
-    Dim F5 As Integer = 16
-    Dim F6 As Short = 1
-    Private F7 As Short
-    Private F8 As Integer
-    Private F9 As Integer
-    Private F10 As Short
-    Private F11 As Short
-    Private F12 As String = "data"
-    Private F13 As Integer
+    Dim Id_RIFF As String = "RIFF"
+    Private Taille_RIFF As Integer
+    Dim Id_WAVE As String = "WAVE"
+    Dim Id_fmt As String = "fmt "
+    Dim Taille_fmt As Integer = 16
+    Dim Format_Audio As Short = 1
+    Private Canaux As Short
+    Private Frequence As Integer
+    Private Octets_Par_Seconde As Integer
+    Private Octets_Par_Echantillon As Short
+    Private Bits_Par_Echantillon As Short
+    Private Id_data As String = "data"
+    Private Taille_data As Integer
 
     Private i1 As Integer, i2 As Integer
     Dim S1 As String, S2 As String
@@ -321,46 +321,47 @@ Public Class Transfert
 
 
         ' Création de l'entête du fichier WAV
-        F1 = "RIFF"
+        Id_RIFF = "RIFF"
         ' On ajoute 44 octets du header moins 8 octets et l'ensemble des données
-        F2 = F2
+        Taille_RIFF = Taille_RIFF
 
         ' Création de l'entête du fichier WAV
-        F3 = F3
-        F4 = F4
-        F5 = 16 ' ecriture dans l'entete ..
-        F6 = 1
-        F7 = Nb_Canaux
-        F8 = fe
-        F9 = Nb_Canaux * fe * (Bit_res / 8)
-        F10 = Nb_Canaux * (Bit_res / 8)
-        F11 = Bit_res
-        F12 = "data"
-        F13 = Nb_Canaux * Lon * 2
+        Id_WAVE = Id_WAVE
+        Id_fmt = Id_fmt
+        Taille_fmt = 16 ' ecriture dans l'entete ..
+        Format_Audio = 1
+        Canaux = Nb_Canaux
+        Frequence = fe
+        Octets_Par_Seconde = Nb_Canaux * fe * (Bit_res / 8)
+        Octets_Par_Echantillon = Nb_Canaux * (Bit_res / 8)
+        Bits_Par_Echantillon = Bit_res
+        Id_data = "data"
+        Taille_data = Nb_Canaux * Lon * 2
 
         ' The RIFF size is the 44-byte header minus the 8 bytes of "RIFF" and this field. For
-        ' 16-bit mono at 44100 Hz, F9 is 88200 bytes per second and F10 is 2.
-        F2 = F13 + 44 - 8 ' 8 voir créer le fichier
-        FilePut(No_D, F1, , False)
-        FilePut(No_D, F2)
-        FilePut(No_D, F3, , False)
-        FilePut(No_D, F4, , False)
-        FilePut(No_D, F5)
-        FilePut(No_D, F6)
-        FilePut(No_D, F7)
-        FilePut(No_D, F8)
-        FilePut(No_D, F9)
-        FilePut(No_D, F10)
-        FilePut(No_D, F11)
-        FilePut(No_D, F12, , False)
-        FilePut(No_D, F13)
+        ' 16-bit mono at 44100 Hz, Octets_Par_Seconde is 88200 bytes per second and
+        ' Octets_Par_Echantillon is 2.
+        Taille_RIFF = Taille_data + 44 - 8 ' 8 voir créer le fichier
+        FilePut(No_D, Id_RIFF, , False)
+        FilePut(No_D, Taille_RIFF)
+        FilePut(No_D, Id_WAVE, , False)
+        FilePut(No_D, Id_fmt, , False)
+        FilePut(No_D, Taille_fmt)
+        FilePut(No_D, Format_Audio)
+        FilePut(No_D, Canaux)
+        FilePut(No_D, Frequence)
+        FilePut(No_D, Octets_Par_Seconde)
+        FilePut(No_D, Octets_Par_Echantillon)
+        FilePut(No_D, Bits_Par_Echantillon)
+        FilePut(No_D, Id_data, , False)
+        FilePut(No_D, Taille_data)
 
 
         ReDim Preserve data(Lon - 1) ' * * * on fait le meme truc que tout a l'heure : resize le tableau avec juste a la bonne dimmension
 
-        ' FilePut writes the Lon samples alone, the F13 bytes the header announces. FilePutObject
-        ' wrote the array as a Variant, with a 12-byte type and bounds descriptor in front, and
-        ' the array held 11 samples more than Lon.
+        ' FilePut writes the Lon samples alone, the Taille_data bytes the header announces.
+        ' FilePutObject wrote the array as a Variant, with a 12-byte type and bounds descriptor in
+        ' front, and the array held 11 samples more than Lon.
         FilePut(No_D, data)
 
 
