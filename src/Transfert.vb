@@ -322,12 +322,8 @@ Public Class Transfert
 
         ' Création de l'entête du fichier WAV
         Id_RIFF = "RIFF"
-        ' On ajoute 44 octets du header moins 8 octets et l'ensemble des données
-        Taille_RIFF = Taille_RIFF
 
         ' Création de l'entête du fichier WAV
-        Id_WAVE = Id_WAVE
-        Id_fmt = Id_fmt
         Taille_fmt = 16 ' ecriture dans l'entete ..
         Format_Audio = 1
         Canaux = Nb_Canaux
