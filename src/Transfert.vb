@@ -73,17 +73,17 @@ Public Class Transfert
         Dim Nb_Canaux As Short
         Dim fe As Integer = 44100
         Dim k As Integer
-        Dim l As Byte
+        Dim Masque As Byte
         Dim timing_synchro As Integer
         Dim timing_0 As Integer
         Dim timing_1 As Integer
         Dim Amorce As Integer
-        Dim InterblocBR As Integer ' inter bloc normal
+        Dim Interbloc As Integer ' inter bloc qui suit le bloc en cours
         Dim InterblocFE As Integer  ' inter bloc FE
-        Dim interbloctime As Integer
+        Dim InterblocNormal As Integer
         Dim A As Byte
         Dim cpt As Integer
-        Dim compteur_cycle As Integer
+        Dim Taille_Matrice As Integer
         Dim nb_bloc As Integer
         Dim B As Byte
         Dim cycle As Integer
@@ -138,14 +138,14 @@ Public Class Transfert
             ' The gap loops run from 0 To the count, which writes count + 1 cycles, so 1 is taken
             ' off here. An entry of 4 gives 4 synchro cycles, and an entry of 1 or less is
             ' rejected.
-            interbloctime = CDbl(TextBox1.Text) - 1
-            If interbloctime <= 0 Then
+            InterblocNormal = CDbl(TextBox1.Text) - 1
+            If InterblocNormal <= 0 Then
                 MsgBox("Nombre de cycle inter-bloc normal n'est pas correct !", MsgBoxStyle.Critical, "Erreur sur le timing inter-bloc normal")
                 Label2.Text = "Relancez la conversion avec de nouveaux paramétres !"
                 Exit Sub
             End If
         Else
-            interbloctime = 80
+            InterblocNormal = 80
         End If
 
         If Width > Largeur_Fermee Then
@@ -186,10 +186,10 @@ Public Class Transfert
         Label2.Text = "Phase 1 création des données"  'petit message pour voir où on en est ....
 
         Lon = 0 ' amorce du chargement de la matrice
-        compteur_cycle = 1000000 ' taille arbitraire pour démarer
+        Taille_Matrice = 1000000 ' taille arbitraire pour démarer
         ' The lead-in is written with no growth check, so it must fit in these first 1,000,000
         ' samples. For example, 3001 cycles of 66 samples take 198,066.
-        ReDim Preserve data(compteur_cycle + 1) ' 2 pour un signal stereo
+        ReDim Preserve data(Taille_Matrice + 1) ' 2 pour un signal stereo
 
 
         ' Partie 0 -- rempli le debut du fichier avec un signal AMORçage synchro
@@ -210,9 +210,9 @@ Public Class Transfert
 
             ' on test si la matrice data doit être agrandi avec un buffer mémoire 150000 de plus, autant
             ' de fois qu'il faut pour un octet et le plus long des blancs qui peut le suivre
-            While Lon > (compteur_cycle - timing_1 * 8 * 2 - (1010 + Math.Max(Amorce, Math.Max(interbloctime, InterblocFE))) * timing_synchro)
-                compteur_cycle = compteur_cycle + 150000
-                ReDim Preserve data(compteur_cycle + 1)
+            While Lon > (Taille_Matrice - timing_1 * 8 * 2 - (1010 + Math.Max(Amorce, Math.Max(InterblocNormal, InterblocFE))) * timing_synchro)
+                Taille_Matrice = Taille_Matrice + 150000
+                ReDim Preserve data(Taille_Matrice + 1)
 
                 ProgressBar1.Value = cpt
 
@@ -223,15 +223,15 @@ Public Class Transfert
 
             FileGet(No_S, A)
 
-            l = 1
+            Masque = 1
             ' début partie 1 - on balaye chacun des 8 bits et rempli le fichier de donnée
             For k = 0 To 7
-                If (A And l) Then
+                If (A And Masque) Then
                     Remplir_bit(timing_1)
                 Else
                     Remplir_bit(timing_0)
                 End If
-                l = l << 1
+                Masque = Masque << 1
             Next
             ' fin partie 1
 
@@ -256,7 +256,7 @@ Public Class Transfert
                     If Long_fixed_bloc > 0 Then
                         cycle = Long_fixed_bloc
                     Else
-                        ' With cycle = 1 and InterblocBR = 0 below, TimingOK stays True and cycle
+                        ' With cycle = 1 and Interbloc = 0 below, TimingOK stays True and cycle
                         ' drops below zero, so the whole file becomes one block without gaps.
                         cycle = 1
                     End If
@@ -272,24 +272,24 @@ Public Class Transfert
                 ' 1 calculer le type de bloc..
                 If Not (Fixed_bloc) Then
                     If B = 254 Then
-                        InterblocBR = InterblocFE
+                        Interbloc = InterblocFE
                     Else
-                        InterblocBR = interbloctime
+                        Interbloc = InterblocNormal
                     End If
                 Else
                     If Long_fixed_bloc > 0 Then
                         ' In fixed-block mode the lead-in length is also the gap after every
                         ' block, the last one included.
-                        InterblocBR = Amorce ' on met un blanc spé
+                        Interbloc = Amorce ' on met un blanc spé
                     Else
-                        InterblocBR = 0 ' c'est la fin de fichier !!
+                        Interbloc = 0 ' c'est la fin de fichier !!
                     End If
                 End If
 
 
-                If InterblocBR <> 0 Then ' ok il y a suite
+                If Interbloc <> 0 Then ' ok il y a suite
 
-                    For k = 0 To InterblocBR
+                    For k = 0 To Interbloc
                         Remplir_bit(timing_synchro)
                     Next
 
