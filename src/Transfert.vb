@@ -113,9 +113,9 @@ Public Class Transfert
             timing_0 = fe * 0.4 / 1000 ' pour pallier le c mal fabriqué sous windows
             timing_1 = fe * 0.9 / 1000
         Else
-            timing_synchro = CDbl(fe * Val(TextBoxSynchro.Text) / 1000)
-            timing_0 = CDbl(fe * Val(TextBoxZero.Text) / 1000)
-            timing_1 = CDbl(fe * Val(TextBoxUn.Text) / 1000)
+            timing_synchro = fe * Val(TextBoxSynchro.Text) / 1000
+            timing_0 = fe * Val(TextBoxZero.Text) / 1000
+            timing_1 = fe * Val(TextBoxUn.Text) / 1000
 
         End If
 
@@ -127,7 +127,7 @@ Public Class Transfert
             If timing_0 < 4 Then msgbox_err = msgbox_err & "un bit à ZERO "
             If timing_1 < 4 Then msgbox_err = msgbox_err & "un bit à UN "
             msgbox_err = msgbox_err & " est trop court !"
-            MsgBox(msgbox_err, 0 & 16, "Erreur sur les timings de bit!")
+            MsgBox(msgbox_err, MsgBoxStyle.Critical, "Erreur sur les timings de bit!")
             Label2.Text = "Relancez la conversion avec de nouveaux paramétres !"
             Exit Sub
         End If
