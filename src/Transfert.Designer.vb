@@ -17,7 +17,7 @@ Partial Class Transfert
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents LabelNom As System.Windows.Forms.Label
     Friend WithEvents Button_Quit As System.Windows.Forms.Button
-    Friend WithEvents btnSinusMono8 As System.Windows.Forms.Button
+    Friend WithEvents Button_Conversion As System.Windows.Forms.Button
     Friend WithEvents Label2ligne As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
@@ -57,7 +57,7 @@ Partial Class Transfert
     'Ne la modifiez pas à l'aide de l'éditeur de code
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.btnSinusMono8 = New System.Windows.Forms.Button()
+        Me.Button_Conversion = New System.Windows.Forms.Button()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.LabelNom = New System.Windows.Forms.Label()
         Me.Button_Quit = New System.Windows.Forms.Button()
@@ -98,14 +98,14 @@ Partial Class Transfert
         Me.GroupBox2.SuspendLayout()
         Me.SuspendLayout()
         '
-        'btnSinusMono8
+        'Button_Conversion
         '
-        Me.btnSinusMono8.Location = New System.Drawing.Point(95, 175)
-        Me.btnSinusMono8.Name = "btnSinusMono8"
-        Me.btnSinusMono8.Size = New System.Drawing.Size(158, 23)
-        Me.btnSinusMono8.TabIndex = 1
-        Me.btnSinusMono8.Text = "Lancer conversion"
-        Me.btnSinusMono8.Visible = False
+        Me.Button_Conversion.Location = New System.Drawing.Point(95, 175)
+        Me.Button_Conversion.Name = "Button_Conversion"
+        Me.Button_Conversion.Size = New System.Drawing.Size(158, 23)
+        Me.Button_Conversion.TabIndex = 1
+        Me.Button_Conversion.Text = "Lancer conversion"
+        Me.Button_Conversion.Visible = False
         '
         'Button1
         '
@@ -470,7 +470,7 @@ Partial Class Transfert
         Me.Controls.Add(Me.Button_Quit)
         Me.Controls.Add(Me.LabelNom)
         Me.Controls.Add(Me.Button1)
-        Me.Controls.Add(Me.btnSinusMono8)
+        Me.Controls.Add(Me.Button_Conversion)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "Transfert"
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide

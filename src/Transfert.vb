@@ -67,7 +67,7 @@ Public Class Transfert
     End Sub
 
 
-    Private Sub btnSinusMono8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSinusMono8.Click
+    Private Sub Button_Conversion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Conversion.Click
         Dim Bit As Integer
         Dim Bit_res As Short
         Dim Nb_Canaux As Short
@@ -402,7 +402,7 @@ Public Class Transfert
 
 
         End With
-        btnSinusMono8.Visible = True
+        Button_Conversion.Visible = True
 
 
     End Sub

@@ -30,7 +30,7 @@ Public Class TransfertTests
         f.Show()
         Machine.Repond_Boite_Fichier(K7)
         f.Button1.PerformClick()
-        f.btnSinusMono8.PerformClick()
+        f.Button_Conversion.PerformClick()
         Dim Octets As Byte() = File.ReadAllBytes(Wav)
         File.Delete(K7) : File.Delete(Wav)
 
@@ -58,7 +58,7 @@ Public Class TransfertTests
         f.TextBoxAmorce.Text = "3000"
         Machine.Repond_Boite_Fichier(Forth)
         f.Button1.PerformClick()
-        f.btnSinusMono8.PerformClick()
+        f.Button_Conversion.PerformClick()
         f.Dispose()
         Wav = Strings.Left(Forth, Forth.Length - 2) & "wav"
         Dim Longueurs As List(Of Integer) = Cycles(File.ReadAllBytes(Wav))
