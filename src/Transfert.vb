@@ -13,19 +13,19 @@ Public Class Transfert
     ''' WAV header fields, written in this order. Integer fields take 4 bytes and Short fields 2, so
     ''' changing a type shifts every later field.
     ''' </summary>
-    Dim F1 As String = "RIFF"
-    Private F2 As Integer
-    Dim F3 As String = "WAVE"
-    Dim F4 As String = "fmt "
-    Dim F5 As Integer = 16
-    Dim F6 As Short = 1
-    Private F7 As Short
-    Private F8 As Integer
-    Private F9 As Integer
-    Private F10 As Short
-    Private F11 As Short
-    Private F12 As String = "data"
-    Private F13 As Integer
+    Dim Id_RIFF As String = "RIFF"
+    Private Taille_RIFF As Integer
+    Dim Id_WAVE As String = "WAVE"
+    Dim Id_fmt As String = "fmt "
+    Dim Taille_fmt As Integer = 16
+    Dim Format_Audio As Short = 1
+    Private Canaux As Short
+    Private Frequence As Integer
+    Private Octets_Par_Seconde As Integer
+    Private Octets_Par_Echantillon As Short
+    Private Bits_Par_Echantillon As Short
+    Private Id_data As String = "data"
+    Private Taille_data As Integer
 
     Private i1 As Integer, i2 As Integer
     Dim S1 As String, S2 As String
@@ -67,23 +67,23 @@ Public Class Transfert
     End Sub
 
 
-    Private Sub btnSinusMono8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSinusMono8.Click
+    Private Sub Button_Conversion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Conversion.Click
         Dim Bit As Integer
         Dim Bit_res As Short
         Dim Nb_Canaux As Short
         Dim fe As Integer = 44100
         Dim k As Integer
-        Dim l As Byte
+        Dim Masque As Byte
         Dim timing_synchro As Integer
         Dim timing_0 As Integer
         Dim timing_1 As Integer
         Dim Amorce As Integer
-        Dim InterblocBR As Integer ' inter bloc normal
+        Dim Interbloc As Integer ' inter bloc qui suit le bloc en cours
         Dim InterblocFE As Integer  ' inter bloc FE
-        Dim interbloctime As Integer
+        Dim InterblocNormal As Integer
         Dim A As Byte
         Dim cpt As Integer
-        Dim compteur_cycle As Integer
+        Dim Taille_Matrice As Integer
         Dim nb_bloc As Integer
         Dim B As Byte
         Dim cycle As Integer
@@ -113,9 +113,9 @@ Public Class Transfert
             timing_0 = fe * 0.4 / 1000 ' pour pallier le c mal fabriqué sous windows
             timing_1 = fe * 0.9 / 1000
         Else
-            timing_synchro = CDbl(fe * Val(TextBoxSynchro.Text) / 1000)
-            timing_0 = CDbl(fe * Val(TextBoxZero.Text) / 1000)
-            timing_1 = CDbl(fe * Val(TextBoxUn.Text) / 1000)
+            timing_synchro = fe * Val(TextBoxSynchro.Text) / 1000
+            timing_0 = fe * Val(TextBoxZero.Text) / 1000
+            timing_1 = fe * Val(TextBoxUn.Text) / 1000
 
         End If
 
@@ -127,7 +127,7 @@ Public Class Transfert
             If timing_0 < 4 Then msgbox_err = msgbox_err & "un bit à ZERO "
             If timing_1 < 4 Then msgbox_err = msgbox_err & "un bit à UN "
             msgbox_err = msgbox_err & " est trop court !"
-            MsgBox(msgbox_err, 0 & 16, "Erreur sur les timings de bit!")
+            MsgBox(msgbox_err, MsgBoxStyle.Critical, "Erreur sur les timings de bit!")
             Label2.Text = "Relancez la conversion avec de nouveaux paramétres !"
             Exit Sub
         End If
@@ -138,14 +138,14 @@ Public Class Transfert
             ' The gap loops run from 0 To the count, which writes count + 1 cycles, so 1 is taken
             ' off here. An entry of 4 gives 4 synchro cycles, and an entry of 1 or less is
             ' rejected.
-            interbloctime = CDbl(TextBox1.Text) - 1
-            If interbloctime <= 0 Then
+            InterblocNormal = CDbl(TextBox1.Text) - 1
+            If InterblocNormal <= 0 Then
                 MsgBox("Nombre de cycle inter-bloc normal n'est pas correct !", MsgBoxStyle.Critical, "Erreur sur le timing inter-bloc normal")
                 Label2.Text = "Relancez la conversion avec de nouveaux paramétres !"
                 Exit Sub
             End If
         Else
-            interbloctime = 80
+            InterblocNormal = 80
         End If
 
         If Width > Largeur_Fermee Then
@@ -186,10 +186,10 @@ Public Class Transfert
         Label2.Text = "Phase 1 création des données"  'petit message pour voir où on en est ....
 
         Lon = 0 ' amorce du chargement de la matrice
-        compteur_cycle = 1000000 ' taille arbitraire pour démarer
+        Taille_Matrice = 1000000 ' taille arbitraire pour démarer
         ' The lead-in is written with no growth check, so it must fit in these first 1,000,000
         ' samples. For example, 3001 cycles of 66 samples take 198,066.
-        ReDim Preserve data(compteur_cycle + 1) ' 2 pour un signal stereo
+        ReDim Preserve data(Taille_Matrice + 1) ' 2 pour un signal stereo
 
 
         ' Partie 0 -- rempli le debut du fichier avec un signal AMORçage synchro
@@ -210,9 +210,9 @@ Public Class Transfert
 
             ' on test si la matrice data doit être agrandi avec un buffer mémoire 150000 de plus, autant
             ' de fois qu'il faut pour un octet et le plus long des blancs qui peut le suivre
-            While Lon > (compteur_cycle - timing_1 * 8 * 2 - (1010 + Math.Max(Amorce, Math.Max(interbloctime, InterblocFE))) * timing_synchro)
-                compteur_cycle = compteur_cycle + 150000
-                ReDim Preserve data(compteur_cycle + 1)
+            While Lon > (Taille_Matrice - timing_1 * 8 * 2 - (1010 + Math.Max(Amorce, Math.Max(InterblocNormal, InterblocFE))) * timing_synchro)
+                Taille_Matrice = Taille_Matrice + 150000
+                ReDim Preserve data(Taille_Matrice + 1)
 
                 ProgressBar1.Value = cpt
 
@@ -223,15 +223,15 @@ Public Class Transfert
 
             FileGet(No_S, A)
 
-            l = 1
+            Masque = 1
             ' début partie 1 - on balaye chacun des 8 bits et rempli le fichier de donnée
             For k = 0 To 7
-                If (A And l) Then
+                If (A And Masque) Then
                     Remplir_bit(timing_1)
                 Else
                     Remplir_bit(timing_0)
                 End If
-                l = l << 1
+                Masque = Masque << 1
             Next
             ' fin partie 1
 
@@ -256,7 +256,7 @@ Public Class Transfert
                     If Long_fixed_bloc > 0 Then
                         cycle = Long_fixed_bloc
                     Else
-                        ' With cycle = 1 and InterblocBR = 0 below, TimingOK stays True and cycle
+                        ' With cycle = 1 and Interbloc = 0 below, TimingOK stays True and cycle
                         ' drops below zero, so the whole file becomes one block without gaps.
                         cycle = 1
                     End If
@@ -272,24 +272,24 @@ Public Class Transfert
                 ' 1 calculer le type de bloc..
                 If Not (Fixed_bloc) Then
                     If B = 254 Then
-                        InterblocBR = InterblocFE
+                        Interbloc = InterblocFE
                     Else
-                        InterblocBR = interbloctime
+                        Interbloc = InterblocNormal
                     End If
                 Else
                     If Long_fixed_bloc > 0 Then
                         ' In fixed-block mode the lead-in length is also the gap after every
                         ' block, the last one included.
-                        InterblocBR = Amorce ' on met un blanc spé
+                        Interbloc = Amorce ' on met un blanc spé
                     Else
-                        InterblocBR = 0 ' c'est la fin de fichier !!
+                        Interbloc = 0 ' c'est la fin de fichier !!
                     End If
                 End If
 
 
-                If InterblocBR <> 0 Then ' ok il y a suite
+                If Interbloc <> 0 Then ' ok il y a suite
 
-                    For k = 0 To InterblocBR
+                    For k = 0 To Interbloc
                         Remplir_bit(timing_synchro)
                     Next
 
@@ -321,46 +321,43 @@ Public Class Transfert
 
 
         ' Création de l'entête du fichier WAV
-        F1 = "RIFF"
-        ' On ajoute 44 octets du header moins 8 octets et l'ensemble des données
-        F2 = F2
+        Id_RIFF = "RIFF"
 
         ' Création de l'entête du fichier WAV
-        F3 = F3
-        F4 = F4
-        F5 = 16 ' ecriture dans l'entete ..
-        F6 = 1
-        F7 = Nb_Canaux
-        F8 = fe
-        F9 = Nb_Canaux * fe * (Bit_res / 8)
-        F10 = Nb_Canaux * (Bit_res / 8)
-        F11 = Bit_res
-        F12 = "data"
-        F13 = Nb_Canaux * Lon * 2
+        Taille_fmt = 16 ' ecriture dans l'entete ..
+        Format_Audio = 1
+        Canaux = Nb_Canaux
+        Frequence = fe
+        Octets_Par_Seconde = Nb_Canaux * fe * (Bit_res / 8)
+        Octets_Par_Echantillon = Nb_Canaux * (Bit_res / 8)
+        Bits_Par_Echantillon = Bit_res
+        Id_data = "data"
+        Taille_data = Nb_Canaux * Lon * 2
 
         ' The RIFF size is the 44-byte header minus the 8 bytes of "RIFF" and this field. For
-        ' 16-bit mono at 44100 Hz, F9 is 88200 bytes per second and F10 is 2.
-        F2 = F13 + 44 - 8 ' 8 voir créer le fichier
-        FilePut(No_D, F1, , False)
-        FilePut(No_D, F2)
-        FilePut(No_D, F3, , False)
-        FilePut(No_D, F4, , False)
-        FilePut(No_D, F5)
-        FilePut(No_D, F6)
-        FilePut(No_D, F7)
-        FilePut(No_D, F8)
-        FilePut(No_D, F9)
-        FilePut(No_D, F10)
-        FilePut(No_D, F11)
-        FilePut(No_D, F12, , False)
-        FilePut(No_D, F13)
+        ' 16-bit mono at 44100 Hz, Octets_Par_Seconde is 88200 bytes per second and
+        ' Octets_Par_Echantillon is 2.
+        Taille_RIFF = Taille_data + 44 - 8 ' 8 voir créer le fichier
+        FilePut(No_D, Id_RIFF, , False)
+        FilePut(No_D, Taille_RIFF)
+        FilePut(No_D, Id_WAVE, , False)
+        FilePut(No_D, Id_fmt, , False)
+        FilePut(No_D, Taille_fmt)
+        FilePut(No_D, Format_Audio)
+        FilePut(No_D, Canaux)
+        FilePut(No_D, Frequence)
+        FilePut(No_D, Octets_Par_Seconde)
+        FilePut(No_D, Octets_Par_Echantillon)
+        FilePut(No_D, Bits_Par_Echantillon)
+        FilePut(No_D, Id_data, , False)
+        FilePut(No_D, Taille_data)
 
 
         ReDim Preserve data(Lon - 1) ' * * * on fait le meme truc que tout a l'heure : resize le tableau avec juste a la bonne dimmension
 
-        ' FilePut writes the Lon samples alone, the F13 bytes the header announces. FilePutObject
-        ' wrote the array as a Variant, with a 12-byte type and bounds descriptor in front, and
-        ' the array held 11 samples more than Lon.
+        ' FilePut writes the Lon samples alone, the Taille_data bytes the header announces.
+        ' FilePutObject wrote the array as a Variant, with a 12-byte type and bounds descriptor in
+        ' front, and the array held 11 samples more than Lon.
         FilePut(No_D, data)
 
 
@@ -405,7 +402,7 @@ Public Class Transfert
 
 
         End With
-        btnSinusMono8.Visible = True
+        Button_Conversion.Visible = True
 
 
     End Sub
