@@ -462,15 +462,15 @@ Public Class Convertisseur
 
 
     Public Function Gris(ByVal xg As Integer, ByVal yg As Integer, ByRef Tbl_Pixel As Byte()) As Byte
-        Dim cc, Lb, Lv, Lr As Integer
-        cc = Tbl_Pixel(xg * 3 + yg * stride)
+        Dim Lb, Luminance, Lv, Lr As Integer
+        Lb = Tbl_Pixel(xg * 3 + yg * stride)
         Lv = Tbl_Pixel(xg * 3 + 1 + yg * stride)
         Lr = Tbl_Pixel(xg * 3 + 2 + yg * stride)
         ' Bytes 0, 1 and 2 are blue, green and red (Format24bppRgb). The weights 76, 151 and 28
-        ' apply to red, green and blue and sum to 255, so Lb ranges over 0..254 (white: 65025 >> 8
-        ' = 254). In black-and-white mode only codes 0 and 2 are used.
-        Lb = (((76 * Lr) + (151 * (Lv)) + (28 * (cc))) >> 8)
-        If Lb > Gamma Then Gris = 2 Else Gris = 0
+        ' apply to red, green and blue and sum to 255, so Luminance ranges over 0..254 (white:
+        ' 65025 >> 8 = 254). In black-and-white mode only codes 0 and 2 are used.
+        Luminance = (((76 * Lr) + (151 * (Lv)) + (28 * (Lb))) >> 8)
+        If Luminance > Gamma Then Gris = 2 Else Gris = 0
     End Function
 
     Public Function Color(ByVal xg As Integer, ByVal yg As Integer, ByRef Tbl_Pixel As Byte()) As Byte
