@@ -44,8 +44,8 @@ Public Class Convertisseur
     Dim Index_Buff As Integer = 0
     Dim Donnee_Source() As Byte
     Dim Name_Wav, Name_HecSon As String
-    Dim FichierSonSon As System.IO.FileStream
-    Dim OctetSonSon(1023) As Byte
+    Dim FichierWav As System.IO.FileStream
+    Dim OctetWav(1023) As Byte
     Dim FichierHec As System.IO.FileStream
     Dim SW As System.IO.StreamWriter
     Dim OctetHec(1023) As Byte
@@ -645,12 +645,12 @@ Public Class Convertisseur
     Private Function Pop_Son() As Byte
         Dim O1 As Byte
         ' IndexSon is shared with Pop_Son_Video; each caller resets it before its loop.
-        If (FichierSonSon.CanRead And IndexSon > 1023) Then
-            FichierSonSon.Read(OctetSonSon, 0, 1024)
+        If (FichierWav.CanRead And IndexSon > 1023) Then
+            FichierWav.Read(OctetWav, 0, 1024)
             IndexSon = 0
         End If
         If (IndexSon > 1023) Then IndexSon = 0
-        O1 = OctetSonSon(IndexSon)
+        O1 = OctetWav(IndexSon)
         IndexSon += 1
         Return O1
     End Function
@@ -715,14 +715,14 @@ Public Class Convertisseur
             MsgBox("La fréquence source DOIT être supérieure à la fréquence à produire (désolé !) ")
             Exit Sub
         End If
-        FichierSonSon = New System.IO.FileStream(Name_Wav, System.IO.FileMode.Open)
+        FichierWav = New System.IO.FileStream(Name_Wav, System.IO.FileMode.Open)
         ' Number of output samples: the source samples after byte 60 times the rate ratio, rounded
         ' down (rounded up, the last sample would read bytes past the end of the file).
-        Accumulated = Int((FichierSonSon.Length - 60) * NbSample)
+        Accumulated = Int((FichierWav.Length - 60) * NbSample)
         ProgressBar1.Maximum = (Accumulated / 100)
         ' Reading starts at byte 60 of the WAV, and each byte is one sample. Output is also
         ' written from position 60.
-        FichierSonSon.Position = 60
+        FichierWav.Position = 60
         ' Past 1023, so the first Pop_Son reads the first block.
         IndexSon = 1024
         FichierHec = New IO.FileStream(Name_HecSon, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None)
@@ -732,7 +732,7 @@ Public Class Convertisseur
         Dim i As Byte
         Dim SON, signe As Integer
         Dim Cv As Double = TrackDi.Value / 100
-        ProgressBar1.Maximum = FichierSonSon.Length / 100
+        ProgressBar1.Maximum = FichierWav.Length / 100
         Dim Secondes As Integer
         Dim TempsMax As Integer = NumericTemps.Value
         Dim SON_NV As Byte
@@ -791,7 +791,7 @@ Public Class Convertisseur
             Push_Hec(1)
         Next
         FichierHec.Close()
-        FichierSonSon.Close()
+        FichierWav.Close()
         MsgBox("Fini !")
     End Sub
 
