@@ -696,9 +696,9 @@ Public Class Convertisseur
         Dim CompteurSon As Long
         Dim Rep_SndOut As String = "C:\Users\user01\Desktop\VB\VB_HectorSD_2.3\bin\Release\Video"
         CompteurSon = 0
-        Dim O, RemplirBlanc As Integer
-        Dim NbSample As Double
-        Dim Accumulated As Long = 0
+        Dim O, Ecart As Integer
+        Dim Rapport_Freq As Double
+        Dim Nb_Echantillons As Long = 0
         If (Flag_Wav = False) Then
             MsgBox("Chargez un WAV d'abord !")
             Exit Sub
@@ -710,16 +710,16 @@ Public Class Convertisseur
 
         ' Output rate over source rate, at most 1. Example: 16000 / 44100 ≈ 0.363, so each output
         ' sample averages about 2 to 3 source bytes.
-        NbSample = Freq_Out.Value / CInt(NumericSource.Value)
-        If NbSample > 1 Then
+        Rapport_Freq = Freq_Out.Value / CInt(NumericSource.Value)
+        If Rapport_Freq > 1 Then
             MsgBox("La fréquence source DOIT être supérieure à la fréquence à produire (désolé !) ")
             Exit Sub
         End If
         FichierWav = New System.IO.FileStream(Name_Wav, System.IO.FileMode.Open)
         ' Number of output samples: the source samples after byte 60 times the rate ratio, rounded
         ' down (rounded up, the last sample would read bytes past the end of the file).
-        Accumulated = Int((FichierWav.Length - 60) * NbSample)
-        ProgressBar1.Maximum = (Accumulated / 100)
+        Nb_Echantillons = Int((FichierWav.Length - 60) * Rapport_Freq)
+        ProgressBar1.Maximum = (Nb_Echantillons / 100)
         ' Reading starts at byte 60 of the WAV, and each byte is one sample. Output is also
         ' written from position 60.
         FichierWav.Position = 60
@@ -736,14 +736,14 @@ Public Class Convertisseur
         Dim Secondes As Integer
         Dim TempsMax As Integer = NumericTemps.Value
         Dim SON_NV As Byte
-        While (CompteurSon < Accumulated And Secondes < TempsMax)
+        While (CompteurSon < Nb_Echantillons And Secondes < TempsMax)
             SON = 0
             Compteur = 0
             ' VariableSon carries the fractional remainder forward, so the number of bytes
             ' averaged varies (2, 3, 3, ...) to hold the rate ratio over time.
             While (VariableSon < 1 And Compteur <= 50)
                 SON = SON + Pop_Son()
-                VariableSon = VariableSon + NbSample
+                VariableSon = VariableSon + Rapport_Freq
                 Compteur = Compteur + 1
             End While
             Compteurb = Compteurb + Compteur
@@ -756,17 +756,17 @@ Public Class Convertisseur
             SON_NV = SON / Compteur
             VariableSon = VariableSon - 1
             If (CheckDith.Checked = False) Then
-                ' RemplirBlanc holds the running difference between what was output (0 or 255) and
+                ' Ecart holds the running difference between what was output (0 or 255) and
                 ' what was asked. With a steady 100: high → 155, low → 55, high → 210. The written
                 ' byte is 128 for high and 0 for low.
-                If (SON_NV >= RemplirBlanc) Then
+                If (SON_NV >= Ecart) Then
                     CodeOutput = 128
                     i = 255
                 Else
                     CodeOutput = 0
                     i = 0
                 End If
-                RemplirBlanc = RemplirBlanc + (CInt(i) - SON_NV)
+                Ecart = Ecart + (CInt(i) - SON_NV)
             Else
                 ' c is the last quantisation error and b the one before. With Cv = 0.5, O = x −
                 ' 0.5 b + 1.5 c.
@@ -803,7 +803,7 @@ Public Class Convertisseur
         NumericSource.Value = 44100
     End Sub
     Private Sub Button66_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button66.Click
-        ' Equal rates make NbSample exactly 1: one output byte per source byte.
+        ' Equal rates make Rapport_Freq exactly 1: one output byte per source byte.
         NumericSource.Value = 66666
         Freq_Out.Value = 66666
     End Sub
