@@ -110,7 +110,6 @@ Public Class Convertisseur
         Dim code(3) As Byte
         Dim X, Y, X4 As Integer
         Dim Niveau(,) As Object
-        Dim Octet As Byte
         Dim NumCoul0, NumCoul1, NumCoul2, NumCoul3 As Byte
         Dim NomL() As String
 
@@ -434,7 +433,6 @@ Public Class Convertisseur
             ' Stepping by 4 therefore adds one sound sample to the first byte of each record. A
             ' record of any other length would shift the sound onto data bytes.
             For Pos As Integer = 0 To Index_Buff - 4 Step 4
-                Octet = Buffer(Pos)
                 Buffer(Pos) += Pop_Son_Video()
             Next Pos
             If Y_Old = 0 Then NEW_PIC = False
@@ -502,14 +500,10 @@ Public Class Convertisseur
     End Function
 
     Public Function ExtractColor(ByVal xg As Integer, ByVal yg As Integer, ByRef Tbl_Pixel As Byte()) As Coul
-        Dim b, v, r As Integer
         ' Format24bppRgb stores each pixel as blue, green, red in memory.
-        b = Tbl_Pixel(xg * 3 + yg * stride)
-        v = Tbl_Pixel(xg * 3 + 1 + yg * stride)
-        r = Tbl_Pixel(xg * 3 + 2 + yg * stride)
-        ExtractColor.B = b
-        ExtractColor.V = v
-        ExtractColor.R = r
+        ExtractColor.B = Tbl_Pixel(xg * 3 + yg * stride)
+        ExtractColor.V = Tbl_Pixel(xg * 3 + 1 + yg * stride)
+        ExtractColor.R = Tbl_Pixel(xg * 3 + 2 + yg * stride)
     End Function
     Private Sub Calcul_Resolution()
         ' Width is always a multiple of 4 (20 to 256). Height is rounded on Integer assignment: 51
