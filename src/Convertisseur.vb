@@ -704,7 +704,7 @@ Public Class Convertisseur
 
         ' Output rate over source rate, at most 1. Example: 16000 / 44100 ≈ 0.363, so each output
         ' sample averages about 2 to 3 source bytes.
-        Rapport_Freq = Freq_Out.Value / CInt(NumericSource.Value)
+        Rapport_Freq = Freq_Out.Value / NumericSource.Value
         If Rapport_Freq > 1 Then
             MsgBox("La fréquence source DOIT être supérieure à la fréquence à produire (désolé !) ")
             Exit Sub
