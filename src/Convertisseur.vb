@@ -44,8 +44,8 @@ Public Class Convertisseur
     Dim Index_Buff As Integer = 0
     Dim Donnee_Source() As Byte
     Dim Name_Wav, Name_HecSon As String
-    Dim FichierSonSon As System.IO.FileStream
-    Dim OctetSonSon(1023) As Byte
+    Dim FichierWav As System.IO.FileStream
+    Dim OctetWav(1023) As Byte
     Dim FichierHec As System.IO.FileStream
     Dim SW As System.IO.StreamWriter
     Dim OctetHec(1023) As Byte
@@ -110,7 +110,6 @@ Public Class Convertisseur
         Dim code(3) As Byte
         Dim X, Y, X4 As Integer
         Dim Niveau(,) As Object
-        Dim Octet As Byte
         Dim NumCoul0, NumCoul1, NumCoul2, NumCoul3 As Byte
         Dim NomL() As String
 
@@ -434,7 +433,6 @@ Public Class Convertisseur
             ' Stepping by 4 therefore adds one sound sample to the first byte of each record. A
             ' record of any other length would shift the sound onto data bytes.
             For Pos As Integer = 0 To Index_Buff - 4 Step 4
-                Octet = Buffer(Pos)
                 Buffer(Pos) += Pop_Son_Video()
             Next Pos
             If Y_Old = 0 Then NEW_PIC = False
@@ -462,15 +460,15 @@ Public Class Convertisseur
 
 
     Public Function Gris(ByVal xg As Integer, ByVal yg As Integer, ByRef Tbl_Pixel As Byte()) As Byte
-        Dim cc, Lb, Lv, Lr As Integer
-        cc = Tbl_Pixel(xg * 3 + yg * stride)
+        Dim Lb, Luminance, Lv, Lr As Integer
+        Lb = Tbl_Pixel(xg * 3 + yg * stride)
         Lv = Tbl_Pixel(xg * 3 + 1 + yg * stride)
         Lr = Tbl_Pixel(xg * 3 + 2 + yg * stride)
         ' Bytes 0, 1 and 2 are blue, green and red (Format24bppRgb). The weights 76, 151 and 28
-        ' apply to red, green and blue and sum to 255, so Lb ranges over 0..254 (white: 65025 >> 8
-        ' = 254). In black-and-white mode only codes 0 and 2 are used.
-        Lb = (((76 * Lr) + (151 * (Lv)) + (28 * (cc))) >> 8)
-        If Lb > Gamma Then Gris = 2 Else Gris = 0
+        ' apply to red, green and blue and sum to 255, so Luminance ranges over 0..254 (white:
+        ' 65025 >> 8 = 254). In black-and-white mode only codes 0 and 2 are used.
+        Luminance = (((76 * Lr) + (151 * (Lv)) + (28 * (Lb))) >> 8)
+        If Luminance > Gamma Then Gris = 2 Else Gris = 0
     End Function
 
     Public Function Color(ByVal xg As Integer, ByVal yg As Integer, ByRef Tbl_Pixel As Byte()) As Byte
@@ -502,14 +500,10 @@ Public Class Convertisseur
     End Function
 
     Public Function ExtractColor(ByVal xg As Integer, ByVal yg As Integer, ByRef Tbl_Pixel As Byte()) As Coul
-        Dim b, v, r As Integer
         ' Format24bppRgb stores each pixel as blue, green, red in memory.
-        b = Tbl_Pixel(xg * 3 + yg * stride)
-        v = Tbl_Pixel(xg * 3 + 1 + yg * stride)
-        r = Tbl_Pixel(xg * 3 + 2 + yg * stride)
-        ExtractColor.B = b
-        ExtractColor.V = v
-        ExtractColor.R = r
+        ExtractColor.B = Tbl_Pixel(xg * 3 + yg * stride)
+        ExtractColor.V = Tbl_Pixel(xg * 3 + 1 + yg * stride)
+        ExtractColor.R = Tbl_Pixel(xg * 3 + 2 + yg * stride)
     End Function
     Private Sub Calcul_Resolution()
         ' Width is always a multiple of 4 (20 to 256). Height is rounded on Integer assignment: 51
@@ -645,12 +639,12 @@ Public Class Convertisseur
     Private Function Pop_Son() As Byte
         Dim O1 As Byte
         ' IndexSon is shared with Pop_Son_Video; each caller resets it before its loop.
-        If (FichierSonSon.CanRead And IndexSon > 1023) Then
-            FichierSonSon.Read(OctetSonSon, 0, 1024)
+        If (FichierWav.CanRead And IndexSon > 1023) Then
+            FichierWav.Read(OctetWav, 0, 1024)
             IndexSon = 0
         End If
         If (IndexSon > 1023) Then IndexSon = 0
-        O1 = OctetSonSon(IndexSon)
+        O1 = OctetWav(IndexSon)
         IndexSon += 1
         Return O1
     End Function
@@ -696,9 +690,9 @@ Public Class Convertisseur
         Dim CompteurSon As Long
         Dim Rep_SndOut As String = "C:\Users\user01\Desktop\VB\VB_HectorSD_2.3\bin\Release\Video"
         CompteurSon = 0
-        Dim O, RemplirBlanc As Integer
-        Dim NbSample As Double
-        Dim Accumulated As Long = 0
+        Dim O, Ecart As Integer
+        Dim Rapport_Freq As Double
+        Dim Nb_Echantillons As Long = 0
         If (Flag_Wav = False) Then
             MsgBox("Chargez un WAV d'abord !")
             Exit Sub
@@ -710,19 +704,19 @@ Public Class Convertisseur
 
         ' Output rate over source rate, at most 1. Example: 16000 / 44100 ≈ 0.363, so each output
         ' sample averages about 2 to 3 source bytes.
-        NbSample = Freq_Out.Value / CInt(NumericSource.Value)
-        If NbSample > 1 Then
+        Rapport_Freq = Freq_Out.Value / NumericSource.Value
+        If Rapport_Freq > 1 Then
             MsgBox("La fréquence source DOIT être supérieure à la fréquence à produire (désolé !) ")
             Exit Sub
         End If
-        FichierSonSon = New System.IO.FileStream(Name_Wav, System.IO.FileMode.Open)
+        FichierWav = New System.IO.FileStream(Name_Wav, System.IO.FileMode.Open)
         ' Number of output samples: the source samples after byte 60 times the rate ratio, rounded
         ' down (rounded up, the last sample would read bytes past the end of the file).
-        Accumulated = Int((FichierSonSon.Length - 60) * NbSample)
-        ProgressBar1.Maximum = (Accumulated / 100)
+        Nb_Echantillons = Int((FichierWav.Length - 60) * Rapport_Freq)
+        ProgressBar1.Maximum = (Nb_Echantillons / 100)
         ' Reading starts at byte 60 of the WAV, and each byte is one sample. Output is also
         ' written from position 60.
-        FichierSonSon.Position = 60
+        FichierWav.Position = 60
         ' Past 1023, so the first Pop_Son reads the first block.
         IndexSon = 1024
         FichierHec = New IO.FileStream(Name_HecSon, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None)
@@ -732,18 +726,18 @@ Public Class Convertisseur
         Dim i As Byte
         Dim SON, signe As Integer
         Dim Cv As Double = TrackDi.Value / 100
-        ProgressBar1.Maximum = FichierSonSon.Length / 100
+        ProgressBar1.Maximum = FichierWav.Length / 100
         Dim Secondes As Integer
         Dim TempsMax As Integer = NumericTemps.Value
         Dim SON_NV As Byte
-        While (CompteurSon < Accumulated And Secondes < TempsMax)
+        While (CompteurSon < Nb_Echantillons And Secondes < TempsMax)
             SON = 0
             Compteur = 0
             ' VariableSon carries the fractional remainder forward, so the number of bytes
             ' averaged varies (2, 3, 3, ...) to hold the rate ratio over time.
             While (VariableSon < 1 And Compteur <= 50)
                 SON = SON + Pop_Son()
-                VariableSon = VariableSon + NbSample
+                VariableSon = VariableSon + Rapport_Freq
                 Compteur = Compteur + 1
             End While
             Compteurb = Compteurb + Compteur
@@ -756,17 +750,17 @@ Public Class Convertisseur
             SON_NV = SON / Compteur
             VariableSon = VariableSon - 1
             If (CheckDith.Checked = False) Then
-                ' RemplirBlanc holds the running difference between what was output (0 or 255) and
+                ' Ecart holds the running difference between what was output (0 or 255) and
                 ' what was asked. With a steady 100: high → 155, low → 55, high → 210. The written
                 ' byte is 128 for high and 0 for low.
-                If (SON_NV >= RemplirBlanc) Then
+                If (SON_NV >= Ecart) Then
                     CodeOutput = 128
                     i = 255
                 Else
                     CodeOutput = 0
                     i = 0
                 End If
-                RemplirBlanc = RemplirBlanc + (CInt(i) - SON_NV)
+                Ecart = Ecart + (CInt(i) - SON_NV)
             Else
                 ' c is the last quantisation error and b the one before. With Cv = 0.5, O = x −
                 ' 0.5 b + 1.5 c.
@@ -791,7 +785,7 @@ Public Class Convertisseur
             Push_Hec(1)
         Next
         FichierHec.Close()
-        FichierSonSon.Close()
+        FichierWav.Close()
         MsgBox("Fini !")
     End Sub
 
@@ -803,7 +797,7 @@ Public Class Convertisseur
         NumericSource.Value = 44100
     End Sub
     Private Sub Button66_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button66.Click
-        ' Equal rates make NbSample exactly 1: one output byte per source byte.
+        ' Equal rates make Rapport_Freq exactly 1: one output byte per source byte.
         NumericSource.Value = 66666
         Freq_Out.Value = 66666
     End Sub
