@@ -10,7 +10,7 @@ Public Class hmd_DialogMEPK7
         Me.Close()
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextNom.TextChanged
+    Private Sub TextNom_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextNom.TextChanged
         If (TextNom.Text.Length > 8) Then
             ' Left keeps the first 8 characters: "ABCDEFGHI" becomes "ABCDEFGH". Setting Text
             ' re-enters this handler, which then stops at length 8, and moves the caret to the
@@ -30,7 +30,7 @@ Public Class hmd_DialogMEPK7
         End If
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioFace0.CheckedChanged
+    Private Sub RadioFace0_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioFace0.CheckedChanged
         ' The two handlers set each other, and the exchange ends once both values agree.
         RadioFace1.Checked = Not RadioFace0.Checked
     End Sub

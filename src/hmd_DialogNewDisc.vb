@@ -10,7 +10,7 @@ Public Class hmd_DialogNewDisc
         Me.Close()
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextBoxF0.TextChanged
+    Private Sub TextBoxF0_TextChanged(sender As System.Object, e As System.EventArgs) Handles TextBoxF0.TextChanged
         ' Every edit of the side 0 name overwrites side 1, so a different side 1 name must be
         ' typed after side 0.
         TextBoxF1.Text = TextBoxF0.Text
