@@ -45,7 +45,7 @@ Partial Class hmd_Main
         Me.Label9 = New System.Windows.Forms.Label()
         Me.RichTextBox2 = New System.Windows.Forms.RichTextBox()
         Me.ButtonK7 = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.ButtonSave = New System.Windows.Forms.Button()
         Me.ButtonNewHMD = New System.Windows.Forms.Button()
         Me.RichTextBox3 = New System.Windows.Forms.RichTextBox()
         Me.Label10 = New System.Windows.Forms.Label()
@@ -270,14 +270,14 @@ Partial Class hmd_Main
         Me.ButtonK7.Text = "Lire fichier K7"
         Me.ButtonK7.UseVisualStyleBackColor = True
         '
-        'Button1
+        'ButtonSave
         '
-        Me.Button1.Location = New System.Drawing.Point(665, 391)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(146, 23)
-        Me.Button1.TabIndex = 1
-        Me.Button1.Text = "Enregistrement fichier HMD"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.ButtonSave.Location = New System.Drawing.Point(665, 391)
+        Me.ButtonSave.Name = "ButtonSave"
+        Me.ButtonSave.Size = New System.Drawing.Size(146, 23)
+        Me.ButtonSave.TabIndex = 1
+        Me.ButtonSave.Text = "Enregistrement fichier HMD"
+        Me.ButtonSave.UseVisualStyleBackColor = True
         '
         'ButtonNewHMD
         '
@@ -529,7 +529,7 @@ Partial Class hmd_Main
         Me.Controls.Add(Me.LblFicHMD)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.ButtonK7)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.ButtonSave)
         Me.Controls.Add(Me.ButtonNewHMD)
         Me.Controls.Add(Me.ButtonOpen)
         Me.Controls.Add(Me.ButtonQuit)
@@ -566,7 +566,7 @@ Partial Class hmd_Main
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents RichTextBox2 As System.Windows.Forms.RichTextBox
     Friend WithEvents ButtonK7 As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ButtonSave As System.Windows.Forms.Button
     Friend WithEvents ButtonNewHMD As System.Windows.Forms.Button
     Friend WithEvents RichTextBox3 As System.Windows.Forms.RichTextBox
     Friend WithEvents Label10 As System.Windows.Forms.Label

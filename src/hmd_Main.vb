@@ -274,7 +274,7 @@ Public Class hmd_Main
         Affiche_data()
 
     End Sub
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub ButtonSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSave.Click
 
         SaveFileDialogHMD.Filter = "Fichier disquette| *.hmd"
         SaveFileDialogHMD.FileName = openFileDialogueHMD.FileName

@@ -107,7 +107,7 @@ Public Class HmdTests
         Next
         ' Rien d'écrit sur la face 0 : ni sur son répertoire, ni à la place de la face 1 (secteur 9).
         Machine.Repond_Boite_Fichier(Fichier & ".sauve")
-        f.Button1.PerformClick()
+        f.ButtonSave.PerformClick()
         Dim Sauve() As Byte = IO.File.ReadAllBytes(Fichier & ".sauve")
         IO.File.Delete(Fichier & ".sauve")
         Assert.Equal(Image.Take(4608), Sauve.Take(4608))
