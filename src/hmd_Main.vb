@@ -39,7 +39,7 @@ Public Class hmd_Main
     ''' Hiding keeps the form instance, so the loaded image and cassette stay in memory if it is
     ''' shown again.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonQuit.Click
+    Private Sub ButtonQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonQuit.Click
         Me.Visible = False
     End Sub
     ''' <summary>
@@ -231,7 +231,7 @@ Public Class hmd_Main
         End If
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNewHMD.Click
+    Private Sub ButtonNewHMD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNewHMD.Click
         ' **** on affiche le dialog de création ****
         Dim Boite As New hmd_DialogNewDisc()
         If Boite.ShowDialog() <> Windows.Forms.DialogResult.OK Then
