@@ -55,7 +55,7 @@ Public Class hmd_Main
     ''' directory of both faces.
     ''' </summary>
     Private Sub Affiche_data()
-        Dim i, f As Integer
+        Dim i As Integer
         Dim Cpt As Integer
         Dim Hex As String
         Dim Ascii As String
@@ -341,7 +341,6 @@ Public Class hmd_Main
 
     Private Sub Lit_K7()
         ' ** on lit k7 en mémoire tant que le pointeur <Longueur fichier
-        Dim Code As Byte
         Dim INI0, INI1, XEQ0, XEQ1, TypeBloc As Byte
         Dim In_Prog As Boolean
         Dim Adresse As Integer
@@ -375,7 +374,6 @@ Public Class hmd_Main
                         Exit Sub
                     End If
                     TypeBloc = data(1)
-                    Code = 0
                     Adresse = INI0 + 256 * INI1
                     ' *** on test si c'est un switch VIDEO ON / OFF ***
                     If Adresse = &H800 Then
