@@ -39,7 +39,7 @@ Public Class hmd_Main
     ''' Hiding keeps the form instance, so the loaded image and cassette stay in memory if it is
     ''' shown again.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonQuit.Click
+    Private Sub ButtonQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonQuit.Click
         Me.Visible = False
     End Sub
     ''' <summary>
@@ -55,7 +55,7 @@ Public Class hmd_Main
     ''' directory of both faces.
     ''' </summary>
     Private Sub Affiche_data()
-        Dim i, f As Integer
+        Dim i As Integer
         Dim Cpt As Integer
         Dim Hex As String
         Dim Ascii As String
@@ -231,7 +231,7 @@ Public Class hmd_Main
         End If
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNewHMD.Click
+    Private Sub ButtonNewHMD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNewHMD.Click
         ' **** on affiche le dialog de création ****
         Dim Boite As New hmd_DialogNewDisc()
         If Boite.ShowDialog() <> Windows.Forms.DialogResult.OK Then
@@ -274,7 +274,7 @@ Public Class hmd_Main
         Affiche_data()
 
     End Sub
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub ButtonSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSave.Click
 
         SaveFileDialogHMD.Filter = "Fichier disquette| *.hmd"
         SaveFileDialogHMD.FileName = openFileDialogueHMD.FileName
@@ -341,7 +341,6 @@ Public Class hmd_Main
 
     Private Sub Lit_K7()
         ' ** on lit k7 en mémoire tant que le pointeur <Longueur fichier
-        Dim Code As Byte
         Dim INI0, INI1, XEQ0, XEQ1, TypeBloc As Byte
         Dim In_Prog As Boolean
         Dim Adresse As Integer
@@ -375,7 +374,6 @@ Public Class hmd_Main
                         Exit Sub
                     End If
                     TypeBloc = data(1)
-                    Code = 0
                     Adresse = INI0 + 256 * INI1
                     ' *** on test si c'est un switch VIDEO ON / OFF ***
                     If Adresse = &H800 Then
